@@ -1366,7 +1366,7 @@ Public Class AddinModule
             If MessageBox.Show(String.Format("There seems to have been a problem contacting the {0} licence service." & vbNewLine & vbNewLine & _
                             "Do you want to send an email to request a licence instead?", Info.ProductName), "Licencing Service", _
                             MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
-                SendEmail(EmailPurpose.RequestLicence, False)
+                SendEmail(EmailPurpose.RequestPP1Licence, False)
             End If
         End If
 
@@ -1438,7 +1438,7 @@ Public Class AddinModule
         ShowDocumentationOnWeb()
     End Sub
 
-    Private Sub AdxRibbonButtonHelpE_OnClick(ByVal sender As System.Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean)
+    Private Sub AdxRibbonButtonHelpE_OnClick(ByVal sender As System.Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean) Handles AdxRibbonButtonHelpE.OnClick
         ShowDocumentationOnWeb()
     End Sub
 
@@ -1506,19 +1506,19 @@ Public Class AddinModule
                 strSubject = "A recommendation"
                 strPopupMsg = "An email has been prepared for you." & vbNewLine & vbNewLine & "Just enter address of the contact(s) you want to tell about " & Info.ProductName & " and personalise the message as appropriate before sending it."
 
-            Case EmailPurpose.DomainName
+            Case EmailPurpose.SendDomainName
 
                 strSubject = "Domain name for " & Info.ProductName
                 strPopupMsg = ""
                 strBody = Info.EnvironmentSummary
 
-            Case EmailPurpose.RequestLicence
+            Case EmailPurpose.RequestPP1Licence
 
                 strSubject = "Licence request for PrintPage1"
                 strPopupMsg = "As the web service was unavailable an email will be sent to Midero Software with the information they need to prepare your licence."
                 strBody = Info.EnvironmentSummary
 
-            Case EmailPurpose.Evaluation
+            Case EmailPurpose.NotifyEvaluation
 
                 strSubject = "Evaluation of Print Just 1 starting"
                 strBody = vbNewLine & vbNewLine & Info.EnvironmentSummary
@@ -1546,7 +1546,7 @@ Public Class AddinModule
                     .Display(False)
                 Else
                     .Send()
-                    If Purpose <> EmailPurpose.Evaluation Then
+                    If Purpose <> EmailPurpose.NotifyEvaluation Then
                         MessageBox.Show(String.Format("Your {0} email has been sent.", strSubject), "Sent", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     End If
                 End If

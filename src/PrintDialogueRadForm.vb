@@ -284,7 +284,7 @@ Public Class PrintDialogueRadForm
                         End If
 
                         ' PageCount feature affects the text shown here.
-                        If My.Settings.PageCount = False Then
+                        If My.Settings.CalculateSavings = False Then
                             strMiscText.AppendLine("To see the number of pages that can be trimmed turn on PageCount. (Click the Options button on the Toolbar.)")
                         End If
                         lblMiscText.Text = strMiscText.ToString

@@ -64,7 +64,7 @@ Public Class clsLicence
         Get
             If m_blnLicenced Then
                 Return True
-            ElseIf RegManager.IntFromRegValue(RegManager.RegKeyEvalsUsed) >= intMaxEvaluationPrints Then
+            ElseIf My.Settings.EvalsUsed >= intMaxEvaluationPrints Then
                 Return False
             Else
                 Return True
@@ -335,7 +335,7 @@ Public Class clsLicence
     Public Sub NoMoreEvaluationMessage()
         Const NO_MORE_EVALUATION_CAPTION As String = " registration needed"
         Dim strText As String = String.Concat(
-            "You have used ", Info.ProductName, " ", RegManager.read(RegManager.RegKeyEvalsUsed), " times." & vbCrLf,
+            "You have used ", Info.ProductName, " ", My.Settings.EvalsUsed.ToString, " times." & vbCrLf,
             vbCrLf & "To use it any more you or your company must pay to register." & vbCrLf,
             vbCrLf & "You can pay for your registration at ", Info.CompanyWebAddress)
         Dim strCaption As String = Info.ProductName & NO_MORE_EVALUATION_CAPTION
@@ -461,14 +461,14 @@ Public Class clsLicence
     Private Sub ShowLicenceNagAboutEvaluationLimits()
         Const NO_MORE_EVALUATION_CAPTION As String = " in evaluation mode"
         Dim MSG_EVALUATION_MODE_SELECTED_PRINTER_PARENT_OR_SETTING_NOT_LICENSED As String = "" &
-            "You have printed " & RegManager.read(RegManager.RegKeyEvalsUsed.ToString) & " emails with " & Info.ProductName & "." & vbCrLf &
+            "You have printed " & My.Settings.EvalsUsed.ToString & " emails with " & Info.ProductName & "." & vbCrLf &
             vbCrLf & "While evaluating you can print up to " & intMaxEvaluationPrints.ToString & "." & vbCrLf &
             vbCrLf & "To print more you will need to register. " & vbCrLf &
             vbCrLf & "To see current prices and order visit " & Info.CompanyWebAddress & vbCrLf &
             vbCrLf & "To check registration click the key icon on the " & Info.ProductName & "  toolbar.  " & vbCrLf &
             vbCrLf & "When we have received both the registration request and your " & vbCrLf &
             "payment we will send you your registration details." & vbCrLf
-        Dim iEvals As String = RegManager.read(RegManager.RegKeyEvalsUsed)
+        Dim iEvals As String = My.Settings.EvalsUsed.ToString
 
         Select Case iEvals
 
