@@ -3,9 +3,13 @@
 ' stand-in and runs Outlook's main window (the Explorer) until it is closed.
 ' Like Outlook (an unmanaged program) with Add-in Express's loader, it runs the add-in in an
 ' application domain of its own that has no managed entry assembly, so that the add-in's
-' My.Application.Info describes the add-in, not this program.
+' My.Application.Info describes the add-in, not this program. Mono reads application settings
+' only from the entry program's .config: the add-in's come from App.config here, as defaults.
 ' Usage: Host.exe <profileFolder>      e.g. mono host/bin/Debug/net48/Host.exe host/sample-profile
 ' App.config points the add-in's web-service setting at the stand-in service on 127.0.0.1.
+Imports System.Configuration
+Imports System.Reflection
+
 Module Program
 
     <STAThread>
@@ -21,6 +25,10 @@ Module Program
     End Function
 
     Private Sub RunOutlook()
+        Dim settings As ApplicationSettingsBase = Type.GetType("PrintJust1.My.MySettings, PrintJust1").GetProperty("Default", BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(Nothing)
+        For Each setting As SettingElement In CType(ConfigurationManager.GetSection("applicationSettings/PrintJust1.My.MySettings"), ClientSettingsSection).Settings
+            settings.Properties(setting.Name).DefaultValue = setting.Value.ValueXml.InnerText
+        Next
         Dim outlook As New Microsoft.Office.Interop.Outlook.Application(CStr(AppDomain.CurrentDomain.GetData("ProfileFolder")))
         Dim addin As New PrintJust1.AddinModule()
         addin.LoadInto(outlook)

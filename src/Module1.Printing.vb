@@ -8,11 +8,6 @@ Partial Module Module1
     ''' The email being printed, made by AnalyseAndPrepareEmail for each message.
     ''' </summary>
     Friend oMailMessage As clsMailMessage
-    ''' <summary>
-    ''' True while clsMailMessage copies a mail in a read-only folder: the copy lands in the same
-    ''' folder, and its ItemAdd must not start print on arrival or print on send.
-    ''' </summary>
-    Friend blnCopyingMailForPrinting As Boolean
 #End Region
 
 #Region "Printing Methods"

@@ -1259,8 +1259,6 @@ Partial Module Module1
 
     Friend Sub PrintOnArrival(ByVal Item As Object)
         If My.Settings.PrintOnArrival = False Then Exit Sub
-        ' The copy clsMailMessage makes to print from a read-only folder is not a mail arriving.
-        If blnCopyingMailForPrinting Then Exit Sub
         Dim blnPreviousValueOfFolderIsReadOnly As Boolean = folderIsReadOnly
         Try
             Log.NewMethod("*** Print on arrival ***")
@@ -1329,7 +1327,6 @@ Partial Module Module1
             ' blnUserPrintingFromSentItems is true only while PrintSingleMessage runs from Sent
             ' Items, so that print does not trigger print-on-send.
             If blnUserPrintingFromSentItems Then Return False
-            If blnCopyingMailForPrinting Then Return False
             If blnPrintOnSendInProgress Then 'second item being sent before the print job for the first has completed
                 ShowMessageForFailedSecondMessagePrint(item)
                 Return False

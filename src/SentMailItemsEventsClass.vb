@@ -9,6 +9,8 @@ Public Class SentMailItemsEventsClass
     End Sub
 
     Public Overrides Sub ProcessItemAdd(ByVal Item As Object)
+        ' The copy that clsMailMessage makes to print from a read-only folder lands here too.
+        If oMailMessage IsNot Nothing AndAlso Item Is oMailMessage.DummyMailItem Then Exit Sub
         PrintOnSend(Item)
     End Sub
 

@@ -172,12 +172,7 @@ Friend Class clsMailMessage
                 strTask = "Showing trimmed text"
                 If m_blnFolderIsReadOnly Then
                     ' Never on the original in a read-only folder: a copy carries the trimmed text.
-                    blnCopyingMailForPrinting = True
-                    Try
-                        m_olDummy = CType(m_olOriginal.Copy(), Outlook.MailItem)
-                    Finally
-                        blnCopyingMailForPrinting = False
-                    End Try
+                    m_olDummy = CType(m_olOriginal.Copy(), Outlook.MailItem)
                     PutTrimmedTextOn(m_olDummy)
                 ElseIf Not My.Settings.PrintPagesOnByDefault Then
                     ' In the Inbox the original shows the trimmed text on screen. With pages printed

@@ -35,7 +35,6 @@ Namespace AddinExpress.MSO
     ''' <summary>What a ribbon callback is told: the control's Id and the window (Explorer or Inspector) it was used in.</summary>
     Public Interface IRibbonControl
         ReadOnly Property Id As String
-        ReadOnly Property Tag As String
         ReadOnly Property Context As Object
     End Interface
 
@@ -50,11 +49,6 @@ Namespace AddinExpress.MSO
         Public ReadOnly Property Id As String Implements IRibbonControl.Id
             Get
                 Return controlId
-            End Get
-        End Property
-        Public ReadOnly Property Tag As String Implements IRibbonControl.Tag
-            Get
-                Return ""
             End Get
         End Property
         Public ReadOnly Property Context As Object Implements IRibbonControl.Context
@@ -75,7 +69,6 @@ Namespace AddinExpress.MSO
             ADXError = errorException
         End Sub
         Public ReadOnly Property ADXError As Exception
-        Public Property Handled As Boolean
     End Class
 
     Public Class ADXOlItemSendEventArgs

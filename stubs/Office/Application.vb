@@ -22,6 +22,7 @@
 ' made by Start, is not announced, as in Outlook), Inspectors.NewInspector(Inspector) (raised before
 ' the Inspector's form is shown); Explorer: Activate, Deactivate, FolderSwitch, SelectionChange,
 ' Close; Inspector: Activate, Deactivate, Close (no methods of those names); Items.ItemAdd(Item).
+' Items.ItemAdd and NewMail are raised later, from the message loop (PostEvent), as Outlook does.
 Namespace Microsoft.Office.Interop.Outlook
 
     ''' <summary>Outlook's _Application interface: the members called through it.</summary>
@@ -61,6 +62,9 @@ Namespace Microsoft.Office.Interop.Outlook
         ' The window (Explorer or Inspector) the user last activated: where commands and shortcuts go.
         Private activeWindowValue As Object
         Private quitRaised As Boolean
+        ' Events waiting for the message loop (PostEvent), in the order they happened.
+        Private ReadOnly postedEvents As New Queue(Of Action)
+        Private postTimer As System.Windows.Forms.Timer
 
         ''' <summary>Stand-in only: opens the mail profile folder (format at the top of this file).
         ''' No window yet: Start shows the Explorer.</summary>
@@ -219,6 +223,21 @@ Namespace Microsoft.Office.Interop.Outlook
             RaiseEvent NewMail()
         End Sub
 
+        ' Runs raise later, from the message loop (a one-shot timer), after those posted before it.
+        Friend Sub PostEvent(raise As Action)
+            postedEvents.Enqueue(raise)
+            If postTimer Is Nothing Then
+                postTimer = New System.Windows.Forms.Timer() With {.Interval = 1}
+                AddHandler postTimer.Tick, Sub()
+                                               postTimer.Stop()
+                                               While postedEvents.Count > 0
+                                                   postedEvents.Dequeue()()
+                                               End While
+                                           End Sub
+            End If
+            postTimer.Start()
+        End Sub
+
         Friend Sub RaiseQuit()
             If quitRaised Then Exit Sub
             quitRaised = True
@@ -296,7 +315,7 @@ Namespace Microsoft.Office.Interop.Outlook
         End Property
 
         ''' <summary>Send/Receive: moves each mail of the Incoming folder into the Inbox as unread,
-        ''' raising the Inbox's Items.ItemAdd for each, then Application.NewMail once.</summary>
+        ''' raising the Inbox's Items.ItemAdd for each, then Application.NewMail once (all later, from the message loop).</summary>
         Public Sub SendAndReceive(showProgressDialog As Boolean)
             Dim inbox = folders(OlDefaultFolders.olFolderInbox)
             Dim arrived As Integer = 0
@@ -304,7 +323,7 @@ Namespace Microsoft.Office.Interop.Outlook
                 inbox.Receive(file)
                 arrived += 1
             Next
-            If arrived > 0 Then app.RaiseNewMail()
+            If arrived > 0 Then app.PostEvent(AddressOf app.RaiseNewMail)
         End Sub
 
         ' The folders the Explorer lists.

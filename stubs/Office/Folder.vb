@@ -51,11 +51,12 @@ Namespace Microsoft.Office.Interop.Outlook
             End Get
         End Property
 
-        ' Puts a saved item into this folder (its file already written here) and raises ItemAdd.
+        ' Puts a saved item into this folder (its file already written here). ItemAdd comes later, from
+        ' the message loop, as in Outlook; not at all for an item no longer here by then (deleted).
         Friend Sub AddItem(item As Object)
             itemList.Add(item)
             RaiseEvent Changed()
-            folderItems.RaiseItemAdd(item)
+            app.PostEvent(Sub() If itemList.Contains(item) Then folderItems.RaiseItemAdd(item))
         End Sub
 
         Friend Sub RemoveItem(item As Object)

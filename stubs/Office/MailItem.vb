@@ -235,7 +235,7 @@ Namespace Microsoft.Office.Interop.Outlook
             End Get
         End Property
 
-        ''' <summary>A duplicate in the same folder (Drafts for an item not saved yet), saved; ItemAdd is raised there.</summary>
+        ''' <summary>A duplicate in the same folder (Drafts for an item not saved yet), saved; ItemAdd is raised there later (not if deleted first).</summary>
         Public Function Copy() As Object
             Dim duplicate = New MailItem(app, BuildMessage(), Nothing)
             duplicate.Folder = If(Folder, app.Session.GetDefaultFolder(OlDefaultFolders.olFolderDrafts))
@@ -345,7 +345,7 @@ Namespace Microsoft.Office.Interop.Outlook
             builder.TextBody = plainBody
             If format = OlBodyFormat.olFormatHTML Then builder.HtmlBody = htmlText
             attachmentList.AddTo(builder)
-            Dim result = New MimeMessage(message.Headers.Where(Function(h) Not h.Field.StartsWith("Content-", StringComparison.OrdinalIgnoreCase) AndAlso
+            Dim result = New MimeMessage(message.Headers.Select(Function(h) h.Clone()).Where(Function(h) Not h.Field.StartsWith("Content-", StringComparison.OrdinalIgnoreCase) AndAlso
                                                                    Not h.Field.Equals("MIME-Version", StringComparison.OrdinalIgnoreCase)))
             result.Body = builder.ToMessageBody()
             result.Headers.Remove("X-Unread")

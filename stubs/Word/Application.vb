@@ -28,7 +28,7 @@ Namespace Microsoft.Office.Interop.Word
         End Property
 
         ''' <summary>The document opened or added last that is still open.</summary>
-        Public ReadOnly Property ActiveDocument As Document
+        Friend ReadOnly Property ActiveDocument As Document
             Get
                 If _documents.Last Is Nothing Then Throw New COMException("This command is not available because no document is open.")
                 Return _documents.Last

@@ -12,7 +12,6 @@ Namespace Microsoft.Office.Interop.Word
     End Enum
 
     Public Enum WdPrintOutRange
-        wdPrintAllDocument = 0
         wdPrintRangeOfPages = 4
     End Enum
 
@@ -21,7 +20,6 @@ Namespace Microsoft.Office.Interop.Word
     End Enum
 
     Public Enum WdLineStyle
-        wdLineStyleNone = 0
         wdLineStyleSingle = 1
     End Enum
 
@@ -38,7 +36,6 @@ Namespace Microsoft.Office.Interop.Word
     End Enum
 
     Public Enum WdParagraphAlignment
-        wdAlignParagraphLeft = 0
         wdAlignParagraphCenter = 1
     End Enum
 

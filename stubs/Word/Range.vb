@@ -105,7 +105,7 @@ Namespace Microsoft.Office.Interop.Word
         End Sub
 
         ''' <summary>Replaces the range with what is on Word's clipboard; the range then covers it.</summary>
-        Public Overridable Sub Paste()
+        Public Sub Paste()
             ReplaceText(Application.ClipboardText)
         End Sub
 
@@ -146,12 +146,6 @@ Namespace Microsoft.Office.Interop.Word
 
         Friend Sub New(document As Document, start As Integer, [end] As Integer)
             MyBase.New(document, start, [end])
-        End Sub
-
-        ''' <summary>Pastes Word's clipboard over the selection, which then sits after the pasted text.</summary>
-        Public Overrides Sub Paste()
-            MyBase.Paste()
-            Start = [End]
         End Sub
     End Class
 
@@ -242,7 +236,7 @@ Namespace Microsoft.Office.Interop.Word
         Public Property Alignment As WdParagraphAlignment
         Public Property LineSpacingRule As WdLineSpacing
         Public Property SpaceAfter As Single
-        Public Property SpaceBefore As Single
+        Friend Property SpaceBefore As Single
 
         Public ReadOnly Property Borders As Borders
             Get
@@ -290,7 +284,7 @@ Namespace Microsoft.Office.Interop.Word
             Me.Code = code
         End Sub
         Friend ReadOnly Property Result As Range
-        Public ReadOnly Property Type As WdFieldType
+        Friend ReadOnly Property Type As WdFieldType
         Friend ReadOnly Property Code As String
     End Class
 
