@@ -879,7 +879,7 @@ Public Class AddinModule
             strShortCutKeyPP1Q = String.Format("Quick Print (CTRL+{0})", My.Settings.ShortCutKeyForPP1Q)
         End If
 
-        AdxRibbonButtonPrintPage1E.Caption = strShortCutKeyPP1
+        AdxRibbonButtonPrintPage1Explorer.Caption = strShortCutKeyPP1
         AdxRibbonButtonPrintPage1Inspector.Caption = strShortCutKeyPP1
         AdxRibbonButtonQuickPrintInspector.Caption = strShortCutKeyPP1Q
         AdxRibbonButtonQuickPrintExplorer.Caption = strShortCutKeyPP1Q

@@ -3,7 +3,7 @@ Imports System.Reflection
 ''' <summary>
 ''' Answers the modal dialogs and message boxes that the add-in opens, so that no test waits
 ''' for a person. While it lives, a timer looks at the open forms; the first rule whose text
-''' fits a dialog's title or message acts on it (clicks a button, fills fields). Every dialog
+''' fits a dialog's form type, title or message acts on it (clicks a button, fills fields). Every dialog
 ''' seen is recorded, message boxes with their text.
 ''' </summary>
 Public Class Dialogs
@@ -19,7 +19,7 @@ Public Class Dialogs
     Private ReadOnly handled As New HashSet(Of Form)
     Private WithEvents tmr As New Timer With {.Interval = 150}
 
-    ''' <summary>Title and message of every dialog seen, in order ("title | message").</summary>
+    ''' <summary>Every dialog seen, in order ("form type | title | message").</summary>
     Public ReadOnly Seen As New List(Of String)
 
     ''' <summary>Button clicked where no rule fits: a message box's OK, else the form is closed.</summary>
@@ -78,7 +78,7 @@ Public Class Dialogs
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             If handled.Contains(f) OrElse Not f.Visible OrElse Not f.Modal Then Continue For
             handled.Add(f)
-            Dim said = f.Text & " | " & MessageOf(f)
+            Dim said = f.GetType().Name & " | " & f.Text & " | " & MessageOf(f)
             Seen.Add(said)
             Dim rule = rules.FirstOrDefault(Function(r) r.Times > 0 AndAlso said.IndexOf(r.Match, StringComparison.OrdinalIgnoreCase) >= 0)
             If rule IsNot Nothing Then

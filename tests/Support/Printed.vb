@@ -6,36 +6,45 @@ Imports System.Threading
 ''' with pdftotext and pdfinfo.
 ''' </summary>
 Public Class Printed
-    Private ReadOnly since As DateTime
     Private ReadOnly before As HashSet(Of String)
 
+    ''' <summary>cups-pdf's folder: PDF in the home directory that the system gives the user.</summary>
     Public Shared ReadOnly Property Folder As String
         Get
-            Return Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+            Dim entry = System.IO.File.ReadAllLines("/etc/passwd").Select(Function(l) l.Split(":"c)).First(Function(f) f(0) = Environment.UserName)
+            Return Path.Combine(entry(5), "PDF")
         End Get
     End Property
 
     Public Sub New()
-        since = DateTime.Now
         before = New HashSet(Of String)(If(Directory.Exists(Folder), Directory.GetFiles(Folder, "*.pdf"), Array.Empty(Of String)()))
     End Sub
 
-    ''' <summary>The PDFs written since this was made, oldest first, once <paramref name="count"/> of them are complete.</summary>
-    Public Function WaitFor(count As Integer, Optional seconds As Integer = 40) As List(Of String)
+    ''' <summary>
+    ''' The complete PDFs written since this was made whose text holds <paramref name="marker"/>
+    ''' (a test's own subject, as other runs may print at the same time), oldest first, once
+    ''' <paramref name="count"/> of them are there or the time is up.
+    ''' </summary>
+    Public Function WaitFor(marker As String, Optional count As Integer = 1, Optional seconds As Integer = 40) As List(Of String)
         Dim found As New List(Of String)
         Ui.PumpUntil(Function()
-                         found = NewFiles()
-                         Return found.Count >= count AndAlso found.All(AddressOf Complete)
+                         found = NewFiles(marker)
+                         Return found.Count >= count
                      End Function, seconds)
         Return found
     End Function
 
-    ''' <summary>The PDFs written since this was made, after waiting a little for stragglers.</summary>
-    Public Function NewFiles(Optional settle As Boolean = False) As List(Of String)
-        If settle Then Ui.Pump(3000)
+    ''' <summary>The complete PDFs written since this was made whose text holds <paramref name="marker"/>.</summary>
+    Public Function NewFiles(marker As String) As List(Of String)
         If Not Directory.Exists(Folder) Then Return New List(Of String)
-        Return Directory.GetFiles(Folder, "*.pdf").Where(Function(f) Not before.Contains(f)).
+        Return Directory.GetFiles(Folder, "*.pdf").Where(Function(f) Not before.Contains(f) AndAlso Complete(f) AndAlso Text(f).Contains(marker)).
             OrderBy(Function(f) File.GetLastWriteTime(f)).ToList()
+    End Function
+
+    ''' <summary>Nothing holding <paramref name="marker"/> is printed within a few seconds.</summary>
+    Public Function NothingPrinted(marker As String) As Boolean
+        Ui.Pump(4000)
+        Return NewFiles(marker).Count = 0
     End Function
 
     Private Shared Function Complete(pdf As String) As Boolean
