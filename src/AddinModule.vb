@@ -1124,7 +1124,7 @@ Public Class AddinModule
             If My.Settings.CompanyOptionEnforceTreatAllMessagesAsReadOnly Then
                 folderIsReadOnly = True
             Else
-                If Not CBool(My.Settings.TreatAllMessagesOptionHasBeenChanged) Then
+                If CBool(My.Settings.TreatAllMessagesOptionHasBeenChanged) Then
                     If oLicence.Licenced Then
                         If My.Settings.TreatAllMessagesAsReadOnly Then
                             folderIsReadOnly = True
@@ -2209,7 +2209,7 @@ Public Class AddinModule
                                     strCode = "StandardPrint"
                                     blnNotAnOlMailItem = True
                                     MessageBox.Show("The selected item is not a standard email message.  It will be printed using Outlook's standard printing method rather than " & Info.ProductName, Info.ProductName & ": Not an email message", MessageBoxButtons.OK)
-                                    StandardPrint()
+                                    StandardPrint(olSelectedItem)
                                     blnNotAnOlMailItem = False
 
                                 End If
@@ -2331,7 +2331,7 @@ Public Class AddinModule
     End Function
 
 
-    Friend Sub StandardPrint()
+    Friend Sub StandardPrint(Optional ByVal olItem As Object = Nothing)
 
         Dim blnPrintCompleted As Boolean
 
@@ -2360,9 +2360,14 @@ Public Class AddinModule
 
                 If Info.OutlookMajorVersion > 12 Then
 
-                    olMail = OLUtils.GetCurrentMailItem()
-                    Log.Record("StandardPrint: " & olMail.Subject)
-                    olMail.PrintOut()
+                    ' A selected item that is not a mail (a report...) is passed in: olMail, a
+                    ' MailItem, cannot hold it.
+                    If olItem Is Nothing Then
+                        olMail = OLUtils.GetCurrentMailItem()
+                        olItem = olMail
+                    End If
+                    Log.Record("StandardPrint: " & olItem.Subject)
+                    olItem.PrintOut()
 
                 End If
 
@@ -2502,6 +2507,10 @@ Public Class AddinModule
         If Not sentItemsEvents Is Nothing Then
             sentItemsEvents.RemoveConnection()
             sentItemsEvents.Dispose()
+        End If
+        If Not inboxItemsEvents Is Nothing Then
+            inboxItemsEvents.RemoveConnection()
+            inboxItemsEvents.Dispose()
         End If
     End Sub
 

@@ -283,9 +283,9 @@ Public Class PrintDialogueRadForm
                             strMiscText.AppendLine("Text was found that can be trimmed, as shown on screen.")
                         End If
 
-                        ' PageCount feature affects the text shown here.
+                        ' The Calculate savings option affects the text shown here.
                         If My.Settings.CalculateSavings = False Then
-                            strMiscText.AppendLine("To see the number of pages that can be trimmed turn on PageCount. (Click the Options button on the Toolbar.)")
+                            strMiscText.AppendLine("To see the number of pages that can be trimmed turn on Calculate savings. (Click the Options button on the Toolbar.)")
                         End If
                         lblMiscText.Text = strMiscText.ToString
                         lblMiscText.BackColor = System.Drawing.Color.Chartreuse

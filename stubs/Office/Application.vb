@@ -91,7 +91,8 @@ Namespace Microsoft.Office.Interop.Outlook
             Dim explorer = New Explorer(Me, mapiNameSpace.GetDefaultFolder(OlDefaultFolders.olFolderInbox))
             explorerList.Add(explorer)
             RaiseEvent Startup()
-            explorer.Form.Show()
+            ' An add-in may have quit Outlook during Startup (its window is then closed).
+            If Not explorer.Form.IsDisposed Then explorer.Form.Show()
         End Sub
 
         Public ReadOnly Property ActiveExplorer As Explorer Implements _Application.ActiveExplorer

@@ -33,6 +33,11 @@ Namespace Microsoft.Office.Interop.Outlook
             Controls.Add(RibbonArea)
             Controls.Add(MenuBar)
             MainMenuStrip = MenuBar
+            ' Mono leaves a window disabled when a modal dialog ends by hiding itself (Windows enables
+            ' it again, as the add-in's Options dialog expects): enable it once no dialog is shown.
+            Dim enabler As New System.Windows.Forms.Timer With {.Interval = 250, .Enabled = True}
+            AddHandler enabler.Tick, Sub() If Not Enabled AndAlso Not System.Windows.Forms.Application.OpenForms.Cast(Of Form).Any(Function(f) f.Modal AndAlso f.Visible) Then Enabled = True
+            AddHandler Disposed, Sub() enabler.Dispose()
             AddHandler Shown, Sub() app.WindowActivated(window)
             AddHandler Activated, Sub() app.WindowActivated(window)
             AddHandler KeyDown,

@@ -37,8 +37,9 @@ Public Class AddinHost
 
     Public Const RegistryKey As String = "Software\CyviTia\pj1"
 
-    ''' <summary>A new user: a profile with no mail, settings, registry and data files cleared.</summary>
-    Public Sub New()
+    ''' <summary>A new user: a profile with no mail, settings, registry and data files cleared;
+    ''' the first-run choice answered with the button <paramref name="firstRunChoice"/>.</summary>
+    Public Sub New(Optional firstRunChoice As String = "Evaluate")
         For Each folder In {"Inbox", "Sent Items", "Drafts", "Incoming"}
             Directory.CreateDirectory(Path.Combine(Profile, folder))
         Next
@@ -53,8 +54,7 @@ Public Class AddinHost
         PrintJust1.My.Settings.Properties("PrintJust1_PP1WebService_PP1Service").DefaultValue = Service.Url
         PrintJust1.My.Settings.Reload()
         Browser.Clear()
-        ' The first-run choice: evaluate.
-        Dialogs.Click("GetLicenceOrEvaluateRadForm", "Evaluate", 1)
+        Dialogs.Click("GetLicenceOrEvaluateRadForm", firstRunChoice, 1)
     End Sub
 
     ''' <summary>Writes a mail into a folder of the profile; returns its file.</summary>
