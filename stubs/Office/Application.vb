@@ -64,7 +64,6 @@ Namespace Microsoft.Office.Interop.Outlook
         Private quitRaised As Boolean
         ' Events waiting for the message loop (PostEvent), in the order they happened.
         Private ReadOnly postedEvents As New Queue(Of Action)
-        Private postTimer As System.Windows.Forms.Timer
 
         ''' <summary>Stand-in only: opens the mail profile folder (format at the top of this file).
         ''' No window yet: Start shows the Explorer.</summary>
@@ -224,18 +223,15 @@ Namespace Microsoft.Office.Interop.Outlook
             RaiseEvent NewMail()
         End Sub
 
-        ' Runs raise later, from the message loop (a one-shot timer), after those posted before it.
+        ' Runs raise later, from the message loop (a one-shot timer of its own, so that it also runs
+        ' while an earlier event's handler shows a modal dialog), after those posted before it.
         Friend Sub PostEvent(raise As Action)
             postedEvents.Enqueue(raise)
-            If postTimer Is Nothing Then
-                postTimer = New System.Windows.Forms.Timer() With {.Interval = 1}
-                AddHandler postTimer.Tick, Sub()
-                                               postTimer.Stop()
-                                               While postedEvents.Count > 0
-                                                   postedEvents.Dequeue()()
-                                               End While
-                                           End Sub
-            End If
+            Dim postTimer As New System.Windows.Forms.Timer() With {.Interval = 1}
+            AddHandler postTimer.Tick, Sub()
+                                           postTimer.Dispose()
+                                           If postedEvents.Count > 0 Then postedEvents.Dequeue()()
+                                       End Sub
             postTimer.Start()
         End Sub
 
