@@ -15,7 +15,6 @@
 ' Keyboard shortcuts and Outlook's own commands come through the Outlook stand-in
 ' (app.PressShortcut("Ctrl+Q"), app.ExecuteCommand("FilePrint")).
 Imports System.ComponentModel
-Imports System.Windows.Forms
 Imports Outlook = Microsoft.Office.Interop.Outlook
 
 Namespace AddinExpress.MSO

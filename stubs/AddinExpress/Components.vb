@@ -5,7 +5,6 @@
 ' them when Caption, Visible or Enabled change. Command bars hold only what is set on them:
 ' Outlook 16 has no command bars, so their events are never raised.
 Imports System.ComponentModel
-Imports System.Windows.Forms
 
 Namespace AddinExpress.MSO
 

@@ -1,6 +1,5 @@
 ' Stand-in for the maker's shared add-in library CyviTia.AddinUtils (ErrorHandler): logs an error,
 ' writes the log and tells the user; deals with a broken user.config file.
-Imports System.Windows.Forms
 Imports Outlook = Microsoft.Office.Interop.Outlook
 
 Namespace CyviTia.AddinUtils

@@ -1,6 +1,5 @@
 ' Stand-in for Outlook's memo-style printing (MailItem.PrintOut): the user's name over a rule,
 ' the header fields, then the body, printed with System.Drawing on the current default printer.
-Imports System.Drawing
 Imports System.Drawing.Printing
 
 Namespace Microsoft.Office.Interop.Outlook

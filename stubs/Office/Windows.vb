@@ -4,8 +4,6 @@
 ' its RibbonArea (a panel where add-ins put their tabs, groups and buttons) and its FileMenu
 ' (Outlook's File menu with "Print" and "Quick Print", named by their idMso "FilePrint" and "FilePrintQuick"; add-ins may insert items, e.g. before
 ' "Print"). Each form has KeyPreview: a Ctrl+key press goes to Application.ShortcutPressed.
-Imports System.Drawing
-Imports System.Windows.Forms
 
 Namespace Microsoft.Office.Interop.Outlook
 

@@ -3,7 +3,6 @@
 ' rebuilt: the print is plain pages naming the file and giving its text as `pdftotext` reads it
 ' (each PDF page starting a new page), or the name alone when the text can't be read.
 Imports System.Drawing.Printing
-Imports System.Windows.Forms
 Imports StandIn.Printing
 
 Namespace Syncfusion.Windows.Forms.PdfViewer

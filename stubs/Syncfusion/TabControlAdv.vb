@@ -4,8 +4,6 @@
 ' the designer leaves for them), one tab under the other, so every tab's name can be read;
 ' colours, close buttons, images, themes, touch sizes and text rotation are kept but not drawn.
 Imports System.ComponentModel
-Imports System.Drawing
-Imports System.Windows.Forms
 
 Namespace Syncfusion.Windows.Forms.Tools
 

@@ -4,7 +4,6 @@
 ' character and 12 points a line, so lines are wrapped at a fixed number of characters derived
 ' from the width between the margins, and a page holds a fixed number of lines. Printing draws
 ' exactly these lines on exactly these pages on the current default printer.
-Imports System.Drawing
 Imports System.Drawing.Printing
 
 Namespace StandIn.Printing

@@ -200,7 +200,7 @@ Public Class OptionsTests
                    Using host As New AddinHost()
                        PrintJust1.My.Settings.PrintOnSend = True
                        PrintJust1.My.Settings.Save()
-                       Dim config = Directory.GetFiles(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "user.config", SearchOption.AllDirectories).Single()
+                       Dim config = Directory.GetFiles(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "user.config", SearchOption.AllDirectories).Single(Function(f) f.Contains("PrintJust1.Tests"))
                        File.WriteAllText(config, "<garbage")
                        Try
                            host.Start()
