@@ -359,29 +359,13 @@ Namespace Microsoft.Office.Interop.Outlook
     End Class
 
     Public Class Explorers
-        Implements IEnumerable
+        Inherits OutlookCollection(Of Explorer)
 
         Public Event NewExplorer(Explorer As Explorer)
-        Private ReadOnly list As New List(Of Explorer)
 
         Friend Sub New()
+            MyBase.New(New List(Of Explorer))
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return list.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(Index As Object) As Explorer
-            Get
-                Return list(CInt(Index) - 1)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return list.ToArray().GetEnumerator()
-        End Function
 
         Friend Sub Add(explorer As Explorer)
             list.Add(explorer)
@@ -398,30 +382,14 @@ Namespace Microsoft.Office.Interop.Outlook
     End Class
 
     Public Class Inspectors
-        Implements IEnumerable
+        Inherits OutlookCollection(Of Inspector)
 
         Public Event NewInspector(Inspector As Inspector)
+
         ' Kept in activation order: the last one is the topmost.
-        Private ReadOnly list As New List(Of Inspector)
-
         Friend Sub New()
+            MyBase.New(New List(Of Inspector))
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return list.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(Index As Object) As Inspector
-            Get
-                Return list(CInt(Index) - 1)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return list.ToArray().GetEnumerator()
-        End Function
 
         Friend Sub Add(inspector As Inspector)
             list.Add(inspector)

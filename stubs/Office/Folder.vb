@@ -88,29 +88,15 @@ Namespace Microsoft.Office.Interop.Outlook
     End Class
 
     Public Class Items
-        Implements IEnumerable
+        Inherits OutlookCollection(Of Object)
 
         Public Event ItemAdd(Item As Object)
-        Private ReadOnly list As List(Of Object)
         Private ReadOnly folder As MAPIFolder
 
         Friend Sub New(list As List(Of Object), folder As MAPIFolder)
-            Me.list = list
+            MyBase.New(list)
             Me.folder = folder
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return list.Count
-            End Get
-        End Property
-
-        ''' <summary>1-based, as Outlook's collections are.</summary>
-        Default Public ReadOnly Property Item(Index As Object) As Object
-            Get
-                Return list(CInt(Index) - 1)
-            End Get
-        End Property
 
         ''' <summary>The items meeting a filter; only "[Unread]=True" / "[Unread]=False" is understood.</summary>
         Public Function Restrict(Filter As String) As Items
@@ -121,10 +107,6 @@ Namespace Microsoft.Office.Interop.Outlook
             Return New Items(list.Where(Function(i) DirectCast(i, IStoredItem).IsUnread = wanted).ToList(), folder)
         End Function
 
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return list.ToArray().GetEnumerator()
-        End Function
-
         Friend Sub RaiseItemAdd(item As Object)
             RaiseEvent ItemAdd(item)
         End Sub
@@ -132,12 +114,22 @@ Namespace Microsoft.Office.Interop.Outlook
     End Class
 
     Public Class Selection
-        Implements IEnumerable
-
-        Private ReadOnly list As List(Of Object)
+        Inherits OutlookCollection(Of Object)
 
         Friend Sub New(items As IEnumerable(Of Object))
-            list = items.ToList()
+            MyBase.New(items.ToList())
+        End Sub
+
+    End Class
+
+    ''' <summary>Stand-in only: what Outlook's collections share: Count, a 1-based Item, For Each.</summary>
+    Public MustInherit Class OutlookCollection(Of T)
+        Implements IEnumerable
+
+        Friend ReadOnly list As List(Of T)
+
+        Friend Sub New(list As List(Of T))
+            Me.list = list
         End Sub
 
         Public ReadOnly Property Count As Integer
@@ -147,14 +139,14 @@ Namespace Microsoft.Office.Interop.Outlook
         End Property
 
         ''' <summary>1-based, as Outlook's collections are.</summary>
-        Default Public ReadOnly Property Item(Index As Object) As Object
+        Default Public ReadOnly Property Item(Index As Object) As T
             Get
                 Return list(CInt(Index) - 1)
             End Get
         End Property
 
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return list.GetEnumerator()
+            Return list.ToArray().GetEnumerator()
         End Function
 
     End Class

@@ -511,27 +511,14 @@ Namespace Microsoft.Office.Interop.Outlook
     End Class
 
     Public Class Attachments
-        Implements IEnumerable
+        Inherits OutlookCollection(Of Attachment)
 
         Private ReadOnly owner As MailItem
-        Private ReadOnly list As New List(Of Attachment)
 
         Friend Sub New(owner As MailItem)
+            MyBase.New(New List(Of Attachment))
             Me.owner = owner
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return list.Count
-            End Get
-        End Property
-
-        ''' <summary>1-based, as Outlook's collections are.</summary>
-        Default Public ReadOnly Property Item(Index As Object) As Attachment
-            Get
-                Return list(CInt(Index) - 1)
-            End Get
-        End Property
 
         ''' <summary>Attaches a file by value (Source is its path); DisplayName defaults to the file name.</summary>
         Public Function Add(Source As Object, Optional Type As Object = Nothing, Optional Position As Object = Nothing, Optional DisplayName As Object = Nothing) As Attachment
@@ -542,10 +529,6 @@ Namespace Microsoft.Office.Interop.Outlook
             list.Add(attachment)
             owner.Changed()
             Return attachment
-        End Function
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return list.GetEnumerator()
         End Function
 
         ' An attachment part of a loaded message.
