@@ -109,32 +109,6 @@ Partial Module Module1
         End Try
         Log.EndMethod()
     End Sub
-
-    ''' <summary>
-    ''' Print on send without headers: the body alone through Word. Without Word (blocked, or no
-    ''' option needs it) Outlook prints the item with its headers.
-    ''' </summary>
-    Friend Sub PrintMailBodyWithoutHeadings(ByVal olM As Outlook.MailItem)
-        Log.NewMethod("PrintMailBodyWithoutHeadings")
-        Dim wrdDoc As Word.Document = Nothing
-        Try
-            If wdApp Is Nothing Then
-                PrepareWordDocumentIfNeeded()
-            End If
-            If wdApp Is Nothing Then
-                olM.PrintOut()
-            Else
-                wrdDoc = wdApp.Documents.Add
-                EditDocumentToMimicCurrentEmail(wrdDoc, olM, IncludeHeadings:=False)
-                wrdDoc.PrintOut()
-            End If
-        Finally
-            If wrdDoc IsNot Nothing Then
-                wrdDoc.Close(SaveChanges:=False)
-            End If
-            Log.EndMethod()
-        End Try
-    End Sub
 #End Region
 
 End Module

@@ -266,12 +266,8 @@ Friend Class clsMailMessage
 
     Private Sub PrintItem(ByVal olItem As Outlook.MailItem, ByVal copies As Integer)
         For intCopy As Integer = 1 To copies
-            If blnPrintingOnSendWithoutHeaders Then
-                PrintMailBodyWithoutHeadings(olItem)
-            Else
-                ' Outlook's memo style, on the default printer.
-                olItem.PrintOut()
-            End If
+            ' Outlook's memo style, on the default printer.
+            olItem.PrintOut()
         Next
         Log.Record("Copies printed: " & copies.ToString)
     End Sub
