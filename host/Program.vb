@@ -33,7 +33,8 @@ Module Program
         Dim addin As New PrintJust1.AddinModule()
         addin.LoadInto(outlook)
         outlook.Start()
-        System.Windows.Forms.Application.Run(outlook.ActiveExplorer.Form)
+        ' No Explorer is left when the add-in quit Outlook during start-up.
+        If outlook.ActiveExplorer IsNot Nothing Then System.Windows.Forms.Application.Run(outlook.ActiveExplorer.Form)
     End Sub
 
 End Module

@@ -8,10 +8,19 @@ Public Class InboxItemsEventsClass
         MyBase.New(ADXModule)
     End Sub
 
+    ' Mails arriving together: printing one lets Outlook's events run (DoEvents), so the next
+    ' one's ItemAdd can come before it is done. They are printed one after the other.
+    Private ReadOnly arrivals As New Queue(Of Object)
+
     Public Overrides Sub ProcessItemAdd(ByVal Item As Object)
-        ' The copy that clsMailMessage makes to print from a read-only folder lands here too.
-        If oMailMessage IsNot Nothing AndAlso Item Is oMailMessage.DummyMailItem Then Exit Sub
-        PrintOnArrival(Item)
+        ' The copies that clsMailMessage makes to print from a read-only folder land here too.
+        If clsMailMessage.PrintCopies.Contains(Item) Then Exit Sub
+        arrivals.Enqueue(Item)
+        If arrivals.Count > 1 Then Exit Sub
+        While arrivals.Count > 0
+            PrintOnArrival(arrivals.Peek())
+            arrivals.Dequeue()
+        End While
     End Sub
 
 End Class

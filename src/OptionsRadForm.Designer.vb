@@ -1037,7 +1037,7 @@ Partial Public Class OptionsRadForm
         Me.DiscardPointsDataGridView.DataSource = Me.DiscardPointsBindingSource1
         Me.DiscardPointsDataGridView.Location = New System.Drawing.Point(0, 181)
         Me.DiscardPointsDataGridView.Name = "DiscardPointsDataGridView"
-        Me.DiscardPointsDataGridView.Size = New System.Drawing.Size(0, 173)
+        Me.DiscardPointsDataGridView.Size = New System.Drawing.Size(686, 173)
         Me.DiscardPointsDataGridView.TabIndex = 0
         '
         'DataGridViewCheckBoxColumn2

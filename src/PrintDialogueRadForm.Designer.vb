@@ -640,6 +640,10 @@ Partial Class PrintDialogueRadForm
         'grpSavingsGreen
         '
         Me.grpSavingsGreen.BackColor = System.Drawing.Color.Transparent
+        Me.grpSavingsGreen.Controls.Add(Me.lblPaperSavingLabel)
+        Me.grpSavingsGreen.Controls.Add(Me.lblPaperSaved)
+        Me.grpSavingsGreen.Controls.Add(Me.lblInkSavingLabel)
+        Me.grpSavingsGreen.Controls.Add(Me.lblInkSaving)
         Me.grpSavingsGreen.Dock = System.Windows.Forms.DockStyle.Top
         Me.grpSavingsGreen.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.grpSavingsGreen.Font = New System.Drawing.Font("Segoe UI", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))

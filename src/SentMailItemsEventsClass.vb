@@ -9,8 +9,8 @@ Public Class SentMailItemsEventsClass
     End Sub
 
     Public Overrides Sub ProcessItemAdd(ByVal Item As Object)
-        ' The copy that clsMailMessage makes to print from a read-only folder lands here too.
-        If oMailMessage IsNot Nothing AndAlso Item Is oMailMessage.DummyMailItem Then Exit Sub
+        ' The copies that clsMailMessage makes to print from a read-only folder land here too.
+        If clsMailMessage.PrintCopies.Contains(Item) Then Exit Sub
         PrintOnSend(Item)
     End Sub
 

@@ -34,7 +34,7 @@ Module VersionChecking
             ' the callback.
             Dim s = args.Result
             If Not String.IsNullOrEmpty(s) AndAlso _
-                    CheckForNewVersion.UserChoosesToViewDownloadPageHavingBeenAlertedToNewVersion(s.Trim()) Then System.Diagnostics.Process.Start("https://www.downloads.example/Home/Download")
+                    CheckForNewVersion.UserChoosesToViewDownloadPageHavingBeenAlertedToNewVersion(s.Trim()) Then Process.Start("https://www.downloads.example/Home/Download")
         Catch ex As Exception
             Log.Error(ex, "", "", False)
         Finally

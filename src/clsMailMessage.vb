@@ -42,6 +42,12 @@ Friend Class clsMailMessage
     Private Shared ReadOnly strLineTags As String() = {"br", "p", "div", "tr", "li", "table", "blockquote", "pre", "ul", "ol", "h1", "h2", "h3", "h4", "h5", "h6"}
     Private Shared ReadOnly strVoidTags As String() = {"br", "hr", "img", "meta", "link", "input", "col", "area", "base", "wbr", "param", "source", "embed"}
 
+    ''' <summary>
+    ''' The copies made for printing and not yet deleted, of every message being printed: their
+    ''' ItemAdd is neither an arriving nor a sent mail.
+    ''' </summary>
+    Friend Shared ReadOnly PrintCopies As New HashSet(Of Object)
+
     Private m_olOriginal As Outlook.MailItem
     Private m_olDummy As Outlook.MailItem
     Private m_blnPrintFooter As Boolean
@@ -173,6 +179,7 @@ Friend Class clsMailMessage
                 If m_blnFolderIsReadOnly Then
                     ' Never on the original in a read-only folder: a copy carries the trimmed text.
                     m_olDummy = CType(m_olOriginal.Copy(), Outlook.MailItem)
+                    PrintCopies.Add(m_olDummy)
                     PutTrimmedTextOn(m_olDummy)
                 ElseIf Not My.Settings.PrintPagesOnByDefault Then
                     ' In the Inbox the original shows the trimmed text on screen. With pages printed
@@ -231,6 +238,7 @@ Friend Class clsMailMessage
             RestoreOriginal()
             If m_olDummy IsNot Nothing Then
                 m_olDummy.Delete()
+                PrintCopies.Remove(m_olDummy)
                 Marshal.ReleaseComObject(m_olDummy)
                 m_olDummy = Nothing
             End If

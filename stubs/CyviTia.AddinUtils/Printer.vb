@@ -73,7 +73,7 @@ Namespace CyviTia.AddinUtils
         Private Shared Sub SetCupsDefault(ByVal printerName As String)
             Dim startInfo As New ProcessStartInfo("lpoptions", "-d " & printerName) With {
                 .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True, .CreateNoWindow = True}
-            Using lpoptions As Process = Process.Start(startInfo)
+            Using lpoptions = Process.Start(startInfo)
                 lpoptions.StandardOutput.ReadToEnd()
                 Dim errors As String = lpoptions.StandardError.ReadToEnd()
                 lpoptions.WaitForExit()

@@ -90,8 +90,9 @@ Namespace Microsoft.Office.Interop.Outlook
             Dim explorer = New Explorer(Me, mapiNameSpace.GetDefaultFolder(OlDefaultFolders.olFolderInbox))
             explorerList.Add(explorer)
             RaiseEvent Startup()
-            ' An add-in may have quit Outlook during Startup (its window is then closed).
-            If Not explorer.Form.IsDisposed Then explorer.Form.Show()
+            ' An add-in may have quit Outlook during Startup: its window, never shown, is then
+            ' disposed without its Closed events, so Outlook ends here.
+            If explorer.Form.IsDisposed Then ExplorerClosed(explorer) Else explorer.Form.Show()
         End Sub
 
         Public ReadOnly Property ActiveExplorer As Explorer Implements _Application.ActiveExplorer

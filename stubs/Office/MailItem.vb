@@ -17,6 +17,7 @@ Namespace Microsoft.Office.Interop.Outlook
         Private unreadFlag As Boolean
         Private isSent As Boolean
         Private savedFlag As Boolean
+        Private isDeleted As Boolean
         Private inspectorObject As Inspector
         Private Property FilePath As String Implements IStoredItem.FilePath
         Private Property Folder As MAPIFolder Implements IStoredItem.Folder
@@ -243,8 +244,9 @@ Namespace Microsoft.Office.Interop.Outlook
             Return duplicate
         End Function
 
-        ''' <summary>Writes the item to its .eml file (a new item goes to Drafts).</summary>
+        ''' <summary>Writes the item to its .eml file (a new item goes to Drafts); a deleted item is refused, as in Outlook.</summary>
         Public Sub Save()
+            If isDeleted Then Throw New InvalidOperationException("The item has been moved or deleted.")
             Dim isNew = FilePath Is Nothing
             If Folder Is Nothing Then Folder = app.Session.GetDefaultFolder(OlDefaultFolders.olFolderDrafts)
             If isNew Then FilePath = StoredItems.NewFileName(Folder.Path)
@@ -257,6 +259,7 @@ Namespace Microsoft.Office.Interop.Outlook
         Public Sub Delete()
             If inspectorObject IsNot Nothing Then inspectorObject.CloseWindow()
             If FilePath IsNot Nothing Then
+                isDeleted = True
                 System.IO.File.Delete(FilePath)
                 Folder.RemoveItem(Me)
                 FilePath = Nothing

@@ -30,22 +30,28 @@ Public Class AutomaticPrintingTests
         Return mail
     End Function
 
+    ''' <summary>Two mails arriving in one Send/Receive (HTML and plain text): each printed once, trimmed; the Inbox holds just them, whole.</summary>
     <Fact>
-    Public Sub MailArrivesBySendReceive_PrintedOnArrival_KeptUnread()
+    Public Sub MailsArriveTogether_EachPrintedOnceOnArrival_InboxHoldsJustThem()
         Ui.Run(Sub()
                    Service.Start()
                    Using host As New AddinHost()
                        host.Start()
                        PrintJust1.My.Settings.PrintOnArrival = True
                        PrintJust1.My.Settings.KeepUnReadAfterPrintOnArrival = True
-                       host.AddMail("Incoming", "Arrival J12 marker", "Printed as it arrives.")
+                       Dim html = "Latest ARRHTML." & vbCrLf & "On Mon, 9 Mar 2026, Sam Taylor wrote:" & vbCrLf & "Older ARRGONE."
+                       host.AddMail("Incoming", "Arrival J12 html", html, html:="<html><body><p>Latest ARRHTML.</p><p>On Mon, 9 Mar 2026, Sam Taylor wrote:</p><blockquote>Older ARRGONE.</blockquote></body></html>")
+                       host.AddMail("Incoming", "Arrival J12 plain", "Latest ARRPLAIN." & vbCrLf & vbCrLf & "-----Original Message-----" & vbCrLf & "Older ARRGONE.")
                        Dim printed As New Printed()
                        SendReceive(host)
-                       Dim pdfs = printed.WaitFor("Arrival J12 marker")
-                       Assert.Single(pdfs)
-                       Assert.Contains("Printed as it arrives.", Printed.Text(pdfs(0)))
-                       Dim arrived = CType(host.Inbox().Items.Item(1), Outlook.MailItem)
-                       Assert.True(arrived.UnRead)
+                       printed.WaitFor("ARRHTML")
+                       printed.WaitFor("ARRPLAIN")
+                       Assert.True(printed.NothingPrinted("ARRGONE"))
+                       Assert.Single(printed.NewFiles("ARRHTML"))
+                       Assert.Single(printed.NewFiles("ARRPLAIN"))
+                       Assert.Equal(2, host.Inbox().Items.Count)
+                       Assert.All(host.Inbox().Items.Cast(Of Outlook.MailItem), Sub(m) Assert.Contains("ARRGONE", m.Body))
+                       Assert.Equal(2, IO.Directory.GetFiles(IO.Path.Combine(host.Profile, "Inbox")).Length)
                    End Using
                End Sub)
     End Sub

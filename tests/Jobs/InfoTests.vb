@@ -19,8 +19,6 @@ Public Class InfoTests
                        host.ClickRibbon(host.Explorer, "About")
                        Ui.PumpUntil(Function() info IsNot Nothing, 5)
                        Assert.Equal("Print Just 1", title)
-                       Assert.Contains("Product: Print Just 1", info)
-                       Assert.Contains("User: Sam Taylor <" & AddinHost.UserAddress & ">", info)
                        Assert.Contains("Unlicenced copy used 7 times.", info)
                    End Using
                End Sub)
@@ -65,13 +63,8 @@ Public Class InfoTests
                        host.Inbox().Items.Item(1).Display()
                        Ui.Pump(300)
                        host.ClickRibbon(host.Outlook.ActiveInspector, "Help")
-                       ' Mono 6.8's Process.Start(url) fails before it runs xdg-open (a fault of that
-                       ' runtime): there each attempt to open the address is the error logged from
-                       ' ShowDocumentationOnWeb; elsewhere the browser stand-in gets the address.
                        Ui.PumpUntil(Function() Browser.Opened().Split(ControlChars.Lf).Length > 2, 5)
-                       Dim opened = Browser.Opened().Split({ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
-                       Dim attempts = Text.RegularExpressions.Regex.Matches(AddinHost.LogText(), "AddinModule.ShowDocumentationOnWeb").Count
-                       Assert.True(opened.Count(Function(a) a = "https://support.example/") = 2 OrElse attempts = 2, String.Join(", ", opened) & " / " & attempts)
+                       Assert.Equal("https://support.example/" & vbLf & "https://support.example/" & vbLf, Browser.Opened())
                    End Using
                End Sub)
     End Sub

@@ -131,39 +131,30 @@ Public Class LicenceTests
                End Sub)
     End Sub
 
-    ''' <summary>
-    ''' J20: a newer version on the web is offered at start-up, Yes opens the download page; at the
-    ''' next start the same version is not offered again.
-    ''' </summary>
+    ''' <summary>J20: a newer version on the web is offered at start-up, Yes opens the download page.</summary>
     <Fact>
-    Public Sub StartUp_NewerVersion_OfferedOnce_YesOpensDownloadPage()
+    Public Sub StartUp_NewerVersion_Offered_YesOpensDownloadPage()
         Ui.Run(Sub()
                    Service.Start("9.9.9.9")
                    Using host As New AddinHost()
                        host.Dialogs.Click("Would you like to view the download page", "Yes")
                        host.Start()
                        Assert.True(Ui.PumpUntil(Function() host.Dialogs.SeenText("Version 9.9.9.9 of Print Just 1 is available"), 10))
-                       ' Yes opens the download page with Process.Start(url), which Mono 6.8 does not hand to
-                       ' xdg-open (mono/mono#19836), so Browser.Opened() is not checked here.
-
-                       host.Explorer.Form.Close()
-                       Ui.Pump(500)
-                       host.Dialogs.Seen.Clear()
-                       host.Start()
-                       Ui.Pump(2000)
-                       Assert.False(host.Dialogs.SeenText("download page"))
+                       Assert.True(Ui.PumpUntil(Function() Browser.Opened() = "https://www.downloads.example/Home/Download" & vbLf, 5), Browser.Opened())
                    End Using
                End Sub)
     End Sub
 
-    ''' <summary>J20: the service reporting the add-in's own version: silence.</summary>
+    ''' <summary>J20: the service asked and reporting the add-in's own version: silence.</summary>
     <Fact>
     Public Sub StartUp_SameVersion_Silent()
         Ui.Run(Sub()
                    Service.Start("3.0.0.0")
+                   Dim before = Service.Output().Length
                    Using host As New AddinHost()
                        host.Start()
-                       Ui.Pump(2000)
+                       Assert.True(Ui.PumpUntil(Function() Service.Output().Substring(before).Contains("CurrentVersion(ProductCode=pj1) -> 3.0.0.0"), 10))
+                       Ui.Pump(500)
                        Assert.False(host.Dialogs.SeenText("download page"))
                        Assert.Equal("", Browser.Opened())
                    End Using

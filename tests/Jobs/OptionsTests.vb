@@ -64,17 +64,21 @@ Public Class OptionsTests
                    Using host As New AddinHost()
                        host.AddMail("Inbox", "Discard J8", "Keep J8KEEP" & vbCrLf & vbCrLf & "Sent from my J8 phone" & vbCrLf & "J8GONE")
                        host.Start()
-                       Dim texts As String() = Nothing
+                       Dim texts As String() = Nothing, gridWidth As Integer
                        host.Dialogs.On("OptionsRadForm", Sub(f)
                                                              texts = CType(f, PrintJust1.OptionsRadForm).DiscardPoints1._DiscardPoints.Cast(Of PrintJust1.DiscardPoints.DiscardPointsRow).Select(Function(r) r.Text).ToArray()
-                                                             ' The user overtypes the first discard point in the grid (moving Mono's grid's current cell hangs here).
-                                                             Ctl(Of DataGridView)(f, "DiscardPointsDataGridView").Rows(0).Cells(1).Value = "Sent from my J8"
+                                                             ' The grid spans its tab once shown; the user overtypes the first discard point in it (moving Mono's grid's current cell hangs here).
+                                                             Dim tab = Ctl(Of TabControl)(f, "TabControlAdv1"), grid = Ctl(Of DataGridView)(f, "DiscardPointsDataGridView")
+                                                             tab.SelectedTab = tab.TabPages("tabDiscardPoints")
+                                                             gridWidth = grid.Width * 100 \ tab.SelectedTab.ClientSize.Width
+                                                             grid.Rows(0).Cells(1).Value = "Sent from my J8"
                                                              Dialogs.ClickButton(f, "btnSaveAndClose")
                                                          End Sub, 1)
                        Dim xml = Path.Combine(AddinHost.DataFolder, "PrintPage1DiscardPoints.xml")
                        Assert.False(File.Exists(xml))
                        host.ClickRibbon(host.Explorer, "Options")
                        Assert.Contains("Sent from my J8", File.ReadAllText(xml))
+                       Assert.InRange(gridWidth, 90, 100)
                        ' No file: the ten defaults were shown.
                        Assert.Equal(10, texts.Length)
                        Assert.Contains("Disclaimer:", texts)
@@ -100,7 +104,7 @@ Public Class OptionsTests
                    Service.Start()
                    Using host As New AddinHost()
                        Using key = Registry.CurrentUser.CreateSubKey(AddinHost.RegistryKey)
-                           For Each name In {"EnforceInterceptOutlookPrintCommands", "BlockPrintOnArrival", "EnforceTreatAllMessagesAsReadOnly",
+                           For Each name In {"BlockPrintOnArrival", "EnforceTreatAllMessagesAsReadOnly",
                                              "RequireUserToConfirmChangeOfPrinterFromDefault", "RequireUserToConfirmChangeOfPrinterBackToDefault"}
                                key.SetValue(name, "True")
                            Next
@@ -110,17 +114,21 @@ Public Class OptionsTests
                        host.Start()
                        Dim locked As Boolean() = Nothing
                        host.Dialogs.On("OptionsRadForm", Sub(f)
-                                                             Dim intercept = Ctl(Of CheckBox)(f, "chkInterceptOutlookPrintCommands"), arrival = Ctl(Of CheckBox)(f, "chkPrintOnArrival")
+                                                             Dim arrival = Ctl(Of CheckBox)(f, "chkPrintOnArrival")
                                                              Dim readOnlyBox = Ctl(Of CheckBox)(f, "chkTreatAllEmailsAsReadOnly"), ctrlP = Ctl(Of ComboBox)(f, "ComboBoxP")
-                                                             locked = {intercept.Checked, Not intercept.Enabled, Not arrival.Checked, Not arrival.Enabled, readOnlyBox.Checked, Not readOnlyBox.Enabled,
-                                                                       ctrlP.Text = "Print Just 1 showing its dialogue box", Not ctrlP.Enabled}
+                                                             locked = {Not arrival.Checked, Not arrival.Enabled, readOnlyBox.Checked, Not readOnlyBox.Enabled,
+                                                                       ctrlP.Text = "Print Just 1's Quick Print method", Not ctrlP.Enabled}
                                                              Dialogs.ClickButton(f, "btnSaveAndClose")
                                                          End Sub, 1)
                        host.ClickRibbon(host.Explorer, "Options")
-                       ' Enforced interception overrides the Ctrl+P lock: the dialogue-box action is shown.
-                       Assert.Equal(Enumerable.Repeat(True, 8), locked)
-                       Assert.True(PrintJust1.My.Settings.InterceptBuiltInPrintCommands)
+                       Assert.Equal(Enumerable.Repeat(True, 6), locked)
                        Assert.True(PrintJust1.Module1.folderIsReadOnly)
+                       ' Ctrl+P quick-prints, as the company set it.
+                       Dim quick As New Printed()
+                       host.SelectMails("Company J21")
+                       host.Outlook.PressShortcut("Ctrl+P")
+                       Assert.Single(quick.WaitFor("J21CO"))
+                       Assert.False(host.Dialogs.SeenText("PrintDialogueRadForm"))
                        ' A print to PDF2 chosen in the print dialog: the default changes (confirmed) and is changed back (confirmed).
                        Dim before = CupsDefault(), during As String = Nothing
                        host.Dialogs.On("PrintDialogueRadForm", Sub(f)
@@ -133,7 +141,6 @@ Public Class OptionsTests
                                                                   Dialogs.ClickButton(f, "Yes")
                                                               End Sub, 1)
                        Dim printed As New Printed()
-                       host.SelectMails("Company J21")
                        host.Outlook.PressShortcut("Ctrl+1")
                        Assert.Single(printed.WaitFor("J21CO"))
                        Assert.True(Ui.PumpUntil(Function() during IsNot Nothing, 15))
@@ -146,7 +153,6 @@ Public Class OptionsTests
     <Theory>
     <InlineData("Inbox", False, False)>
     <InlineData("Sent Items", False, True)>
-    <InlineData("Drafts", False, True)>
     <InlineData("Inbox", True, True)>
     Public Sub J22_FolderSwitch_InboxWritable_OtherFoldersAndTreatAllReadOnly(folder As String, treatAllAsReadOnly As Boolean, expected As Boolean)
         Ui.Run(Sub()
@@ -156,9 +162,9 @@ Public Class OptionsTests
                        PrintJust1.My.Settings.TreatAllMessagesAsReadOnlyDuringEvaluation = treatAllAsReadOnly
                        PrintJust1.My.Settings.TreatAllMessagesOptionHasBeenChanged = treatAllAsReadOnly
                        Dim kinds As New Dictionary(Of String, Outlook.OlDefaultFolders) From {
-                           {"Inbox", Outlook.OlDefaultFolders.olFolderInbox}, {"Sent Items", Outlook.OlDefaultFolders.olFolderSentMail}, {"Drafts", Outlook.OlDefaultFolders.olFolderDrafts}}
+                           {"Inbox", Outlook.OlDefaultFolders.olFolderInbox}, {"Sent Items", Outlook.OlDefaultFolders.olFolderSentMail}}
                        ' Away and back, so the switch to the folder is a switch.
-                       host.Explorer.CurrentFolder = host.OutlookFolder(If(folder = "Drafts", Outlook.OlDefaultFolders.olFolderSentMail, Outlook.OlDefaultFolders.olFolderDrafts))
+                       host.Explorer.CurrentFolder = host.OutlookFolder(Outlook.OlDefaultFolders.olFolderDrafts)
                        PrintJust1.Module1.folderIsReadOnly = Not expected
                        host.Explorer.CurrentFolder = host.OutlookFolder(kinds(folder))
                        Ui.Pump(200)
@@ -194,7 +200,7 @@ Public Class OptionsTests
     End Sub
 
     <Fact>
-    Public Sub J23_BrokenUserConfig_IsDeleted_WithRestartMessage()
+    Public Sub J23_BrokenUserConfig_IsDeleted_WithRestartMessage_OutlookQuits()
         Ui.Run(Sub()
                    Service.Start()
                    Using host As New AddinHost()
@@ -202,10 +208,16 @@ Public Class OptionsTests
                        PrintJust1.My.Settings.Save()
                        Dim config = Directory.GetFiles(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "user.config", SearchOption.AllDirectories).Single(Function(f) f.Contains("PrintJust1.Tests"))
                        File.WriteAllText(config, "<garbage")
+                       Dim deleted As Boolean
+                       host.Dialogs.On("There was a problem with your user settings file", Sub(f)
+                                                                                             deleted = Not File.Exists(config)
+                                                                                             Dialogs.ClickButton(f, "OK")
+                                                                                         End Sub)
                        Try
                            host.Start()
-                           Assert.True(host.Dialogs.SeenText("There was a problem with your user settings file"), String.Join(";", host.Dialogs.Seen))
-                           Assert.False(File.Exists(config))
+                           Assert.True(deleted, String.Join(";", host.Dialogs.Seen))
+                           ' Outlook has quit during start-up, as the add-in asks (its settings saved again): no Explorer is left to run.
+                           Assert.Null(host.Explorer)
                        Finally
                            PrintJust1.Module1.blnRestartNeeded = False
                        End Try

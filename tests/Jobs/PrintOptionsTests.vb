@@ -19,12 +19,25 @@ Public Class PrintOptionsTests
                        host.Start()
                        PrintJust1.My.Settings.CalculateSavings = True
                        PrintJust1.My.Settings.DoubleSidedPrinting = True
+                       PrintJust1.My.Settings.PrintPagesOptionAvailable = True
                        Dim dlg As PrintJust1.PrintDialogueRadForm = Nothing
-                       Dim shown As String() = Nothing
+                       Dim shown As String() = Nothing, savings As New List(Of String)
                        host.Dialogs.On("PrintDialogueRadForm", Sub(f)
                                                                    dlg = CType(f, PrintJust1.PrintDialogueRadForm)
                                                                    shown = {dlg.lblPagesInEmail.Text, dlg.lblPagesAfterTrimming.Text, dlg.lblSheetsInEmail.Text, dlg.lblSheetsAfterTrimming.Text,
                                                                             dlg.lblCharsInEmail.Text, dlg.lblCharsAfterTrimming.Text, dlg.lblInkSaving.Text, dlg.lblPaperSaved.Text}
+                                                                   ' The Savings box of each choice: paper and ink saved on the choice's colour, as shown.
+                                                                   Dim labels = {dlg.lblPaperSavingLabel, dlg.lblPaperSaved, dlg.lblInkSavingLabel, dlg.lblInkSaving}
+                                                                   Dim look = Sub() savings.Add(String.Join(" ", labels.Where(Function(l) l.Visible AndAlso dlg.grpSavingsGreen.Contains(l)).Select(Function(l) l.Text & "/" & l.BackColor.Name)))
+                                                                   look()
+                                                                   dlg.optPrintPages.PerformClick()
+                                                                   dlg.NumberOfPagesToPrintUpDown.Value = 2
+                                                                   look()
+                                                                   dlg.NumberOfPagesToPrintUpDown.Value = 3
+                                                                   look()
+                                                                   dlg.optFullText.PerformClick()
+                                                                   look()
+                                                                   dlg.optJustCurrentMessage.PerformClick()
                                                                    Dialogs.ClickButton(f, "RadButtonPrint")
                                                                End Sub)
                        Dim printed As New Printed()
@@ -37,6 +50,10 @@ Public Class PrintOptionsTests
                        Assert.True(CInt(shown(4).Replace(",", "")) > 5 * CInt(shown(5).Replace(",", "")), String.Join(" ", shown))
                        Assert.Equal("50%", shown(7))
                        Assert.Matches("^9\d%$", shown(6))
+                       Assert.Matches("^Paper Saving/Chartreuse 50%/Chartreuse Ink saving/Chartreuse 9\d%/Chartreuse$", savings(0))
+                       Assert.Matches("^Paper Saving/Orange 50%/Orange Ink saving/Orange \d+%/Orange$", savings(1))
+                       Assert.Matches("^Paper Saving/Orange 25%/Orange Ink saving/Orange \d+%/Orange$", savings(2))
+                       Assert.Equal("Paper Saving/OrangeRed 0%/OrangeRed Ink saving/OrangeRed 0%/OrangeRed", savings(3))
                        Assert.Single(printed.WaitFor("J9SAVE"))
                    End Using
                End Sub)
@@ -80,23 +97,26 @@ Public Class PrintOptionsTests
     End Sub
 
     ''' <summary>
-    ''' J11: the dialog's "print attachments" box: the mail, the PDF (PDF viewer), the text file (Word)
-    ''' and the .csv (Excel) are printed. Another kind (first here) goes to the shell's "printto",
-    ''' which Mono can't start (its message box is answered); the others still print.
+    ''' J11: the dialog's "print attachments" box: the mail, the PDF (PDF viewer), the text file (Word),
+    ''' the .csv (Excel) and another kind, a picture (the shell's "printto"), are printed.
     ''' </summary>
     <Fact>
     Public Sub J11_PrintAttachments_EachKindReachesThePrinter()
         Ui.Run(Sub()
                    Service.Start()
                    Dim dir = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "pj1-att-" & Guid.NewGuid().ToString("N"))).FullName
-                   Dim files = {Path.Combine(dir, "report.pdf"), Path.Combine(dir, "letter.txt"), Path.Combine(dir, "figures.csv"), Path.Combine(dir, "diagram.png")}
+                   ' cups-pdf names a PDF after its job's title, the picture's file name here.
+                   Dim picture = "J11p" & Guid.NewGuid().ToString("N").Substring(0, 6)
+                   Dim files = {Path.Combine(dir, "report.pdf"), Path.Combine(dir, "letter.txt"), Path.Combine(dir, "figures.csv"), Path.Combine(dir, picture & ".png")}
                    File.WriteAllText(files(0), "%PDF-1.4" & vbLf & "1 0 obj<</Type/Catalog/Pages 2 0 R>>endobj" & vbLf & "2 0 obj<</Type/Pages/Kids[3 0 R]/Count 1>>endobj" & vbLf &
                                      "3 0 obj<</Type/Page/Parent 2 0 R/MediaBox[0 0 300 200]/Contents 4 0 R/Resources<</Font<</F1 5 0 R>>>>>>endobj" & vbLf &
                                      "4 0 obj<</Length 40>>stream" & vbLf & "BT /F1 12 Tf 20 100 Td (J11PDFX) Tj ET" & vbLf & "endstream endobj" & vbLf &
                                      "5 0 obj<</Type/Font/Subtype/Type1/BaseFont/Helvetica>>endobj" & vbLf & "trailer<</Root 1 0 R>>" & vbLf & "%%EOF" & vbLf)
                    File.WriteAllText(files(1), "Dear Sam," & vbLf & "J11WORDX letter text." & vbLf)
                    File.WriteAllText(files(2), "Item,Amount" & vbLf & "J11EXCELX,42" & vbLf)
-                   File.WriteAllBytes(files(3), {137, 80, 78, 71, 13, 10, 26, 10})
+                   Using bmp As New Drawing.Bitmap(40, 20)
+                       bmp.Save(files(3), Drawing.Imaging.ImageFormat.Png)
+                   End Using
                    Using host As New AddinHost()
                        host.AddMail("Inbox", "Attachments J11", "Please print the attached J11MAILX.", attachments:={files(3), files(0), files(1), files(2)})
                        host.Start()
@@ -112,6 +132,7 @@ Public Class PrintOptionsTests
                        For Each marker In {"J11MAILX", "J11PDFX", "J11WORDX", "J11EXCELX"}
                            Assert.True(printed.WaitFor(marker).Count = 1, marker & " not printed")
                        Next
+                       Assert.True(Ui.PumpUntil(Function() Directory.GetFiles(Printed.Folder, picture & "*.pdf").Length = 1, 40), "picture not printed")
                        Assert.True(PrintJust1.My.Settings.PrintAttachments)
                    End Using
                    Directory.Delete(dir, True)

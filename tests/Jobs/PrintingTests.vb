@@ -99,22 +99,21 @@ Public Class PrintingTests
                End Sub)
     End Sub
 
-    ''' <summary>Outlook's File > Print / Quick Print: PJ1 prints trimmed when the option is on, Outlook prints the whole mail when off.</summary>
+    ''' <summary>Outlook's File > Print / Quick Print: PJ1 prints trimmed when the option is on (off, Outlook prints: J4's first row).</summary>
     <Theory>
-    <InlineData("FilePrint", True)>
-    <InlineData("FilePrintQuick", True)>
-    <InlineData("FilePrint", False)>
-    Public Sub J5_OutlooksPrintCommands_InterceptedWhenOptionOn(command As String, intercept As Boolean)
+    <InlineData("FilePrint")>
+    <InlineData("FilePrintQuick")>
+    Public Sub J5_OutlooksPrintCommands_InterceptedWhenOptionOn(command As String)
         Ui.Run(Sub()
                    Service.Start()
-                   Dim marker = "J5" & command & intercept.ToString()
+                   Dim marker = "J5" & command
                    Using host = StartWith(New AddinHost(), marker)
-                       SetInOptions(host, Sub(f) Dialogs.Find(Of CheckBox)(f, "chkInterceptOutlookPrintCommands").Checked = intercept)
+                       SetInOptions(host, Sub(f) Dialogs.Find(Of CheckBox)(f, "chkInterceptOutlookPrintCommands").Checked = True)
                        host.Dialogs.Click("PrintDialogueRadForm", "RadButtonPrint")
                        Dim printed As New Printed()
                        host.Outlook.ExecuteCommand(command)
-                       If intercept Then AssertTrimmed(printed, marker) Else AssertWhole(printed, marker)
-                       Assert.Equal(intercept AndAlso command = "FilePrint", host.Dialogs.SeenText("PrintDialogueRadForm"))
+                       AssertTrimmed(printed, marker)
+                       Assert.Equal(command = "FilePrint", host.Dialogs.SeenText("PrintDialogueRadForm"))
                    End Using
                End Sub)
     End Sub

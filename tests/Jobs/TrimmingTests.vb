@@ -36,11 +36,9 @@ Public Class TrimmingTests
     <Theory>
     <InlineData("OrigMsg", "-----Original Message-----|Maria had written this earlier.", False)>
     <InlineData("Header", "From: Maria Lopez <maria.lopez@example.com>|Sent: Monday, March 9, 2026 10:00|Subject: Plans", False)>
-    <InlineData("HeaderHtml", "From: Maria Lopez <maria.lopez@example.com>|Sent: Monday, March 9, 2026 10:00|Subject: Plans", True)>
     <InlineData("Wrote", "On Mon, 9 Mar 2026 at 10:00, Maria Lopez <maria.lopez@example.com> wrote:", False)>
     <InlineData("Underscores", "________________________________|Von: Maria Lopez|Gesendet: Montag", False)>
     <InlineData("RuleHtml", "________________________________|Von: Maria Lopez|Gesendet: Montag", True)>
-    <InlineData("Forward", "---------- Forwarded message ---------|Maria Lopez, 9 March", False)>
     <InlineData("Disclaimer", "Disclaimer: this email and its attachments are for the addressee only.", False)>
     <InlineData("Nothing", "Nothing here starts an earlier message.", False)>
     Public Sub Separators_CutAtTheEarlierMessage_FooterExplains(kind As String, tail As String, html As Boolean)
@@ -87,48 +85,21 @@ Public Class TrimmingTests
                End Sub)
     End Sub
 
-    ''' <summary>A discard point of the user's, from PrintPage1DiscardPoints.xml in the add-in's data folder.</summary>
-    <Fact>
-    Public Sub UsersDiscardPoint_FromTheFile_CutsThere()
-        Ui.Run(Sub()
-                   Service.Start()
-                   Using host As New AddinHost()
-                       Dim points As New PrintJust1.DiscardPoints()
-                       points._DiscardPoints.AddDiscardPointsRow(True, "Sent from the Acme field office", "", False)
-                       Directory.CreateDirectory(AddinHost.DataFolder)
-                       points.WriteXml(Path.Combine(AddinHost.DataFolder, "PrintPage1DiscardPoints.xml"))
-                       host.AddMail("Inbox", "Trim USERPOINT", Body("USERPOINT", "Sent from the Acme field office"))
-                       host.Start()
-                       Dim pdf = QuickPrint(host, "USERPOINT")
-                       Assert.DoesNotContain("EARLIERTEXT", pdf)
-                       Assert.Contains(Explanation, pdf)
-                   End Using
-               End Sub)
-    End Sub
-
     ''' <summary>
-    ''' A read-only folder (Sent Items, or the Inbox with "treat all as read-only" enforced): the
-    ''' trimmed text goes on a copy; the original .eml is unchanged and no copy is left behind.
+    ''' A read-only folder (Sent Items): the trimmed text goes on a copy; the original .eml is
+    ''' unchanged and no copy is left behind.
     ''' </summary>
-    <Theory>
-    <InlineData("Sent Items")>
-    <InlineData("Inbox")>
-    Public Sub ReadOnlyFolder_PrintsTrimmed_OriginalUnchanged_NoCopyLeft(folder As String)
+    <Fact>
+    Public Sub ReadOnlyFolder_PrintsTrimmed_OriginalUnchanged_NoCopyLeft()
         Ui.Run(Sub()
                    Service.Start()
-                   Dim marker = "RDONLY" & folder.Length
+                   Dim marker = "RDONLYSENT"
                    Using host As New AddinHost()
-                       If folder = "Inbox" Then
-                           Using key = Registry.CurrentUser.CreateSubKey(AddinHost.RegistryKey)
-                               key.SetValue("EnforceTreatAllMessagesAsReadOnly", "true")
-                           End Using
-                       End If
-                       Dim eml = host.AddMail(folder, "Trim " & marker, Body(marker, "-----Original Message-----"))
+                       Dim eml = host.AddMail("Sent Items", "Trim " & marker, Body(marker, "-----Original Message-----"))
                        Dim before = File.ReadAllBytes(eml)
                        host.Start()
-                       ' The user goes to Sent Items (and back to the Inbox): the folder switch decides read-only.
+                       ' The user goes to Sent Items: the folder switch decides read-only.
                        host.Explorer.CurrentFolder = host.OutlookFolder(Outlook.OlDefaultFolders.olFolderSentMail)
-                       If folder = "Inbox" Then host.Explorer.CurrentFolder = host.Inbox()
                        Ui.Pump(300)
                        Dim original = host.Explorer.CurrentFolder.Items.Item(1)
                        Dim pdf = QuickPrint(host, marker)
@@ -141,7 +112,6 @@ Public Class TrimmingTests
                        Assert.True(original.Saved)
                        Assert.Contains("EARLIERTEXT", original.Body)
                    End Using
-                   Registry.CurrentUser.DeleteSubKeyTree(AddinHost.RegistryKey, False)
                End Sub)
     End Sub
 

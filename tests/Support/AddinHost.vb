@@ -153,8 +153,16 @@ Public Module Service
     ''' <summary>8731, or $PP1_PORT where several runs share the machine.</summary>
     Public ReadOnly Port As Integer = CInt(If(Environment.GetEnvironmentVariable("PP1_PORT"), "8731"))
     Public ReadOnly Url As String = "http://127.0.0.1:" & Port & "/WebServices/PP1WebService.asmx"
-    Private server As Process
+    Private server As System.Diagnostics.Process
     Private serverVersion As String
+    Private ReadOnly said As New Text.StringBuilder()
+
+    ''' <summary>What the service has written: a line per call it answered.</summary>
+    Public Function Output() As String
+        SyncLock said
+            Return said.ToString()
+        End SyncLock
+    End Function
 
     ''' <summary>Runs the service answering <paramref name="version"/> as the current version.</summary>
     Public Sub Start(Optional version As String = "3.0.0.0")
@@ -163,7 +171,15 @@ Public Module Service
         Dim exe = Path.Combine(AddinHost.RepoRoot, "stubs", "PP1Service", "bin", "Debug", "net48", "PP1Service.exe")
         server = Process.Start(New ProcessStartInfo("mono", """" & exe & """ " & Port & " " & version) With {
             .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
-        server.StandardOutput.ReadLine()   ' "listening ..."
+        Dim listening As New Threading.ManualResetEventSlim()
+        AddHandler server.OutputDataReceived, Sub(sender, e)
+                                                  SyncLock said
+                                                      said.AppendLine(e.Data)
+                                                  End SyncLock
+                                                  listening.Set()   ' "listening ..."
+                                              End Sub
+        server.BeginOutputReadLine()
+        listening.Wait(10000)
         AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() [Stop]()
         serverVersion = version
     End Sub
@@ -179,7 +195,7 @@ End Module
 
 ''' <summary>The browser stand-in (stubs/xdg-open) first on PATH; the addresses it was asked to open.</summary>
 Public Module Browser
-    Private ReadOnly logFile As String = Path.Combine(Path.GetTempPath(), "pj1-xdg-open-" & Process.GetCurrentProcess().Id & ".log")
+    Private ReadOnly logFile As String = Path.Combine(Path.GetTempPath(), "pj1-xdg-open-" & System.Diagnostics.Process.GetCurrentProcess().Id & ".log")
 
     Sub New()
         Environment.SetEnvironmentVariable("PATH", Path.Combine(AddinHost.RepoRoot, "stubs", "xdg-open") & ":" & Environment.GetEnvironmentVariable("PATH"))

@@ -41,9 +41,10 @@ Public Class Printed
             OrderBy(Function(f) File.GetLastWriteTime(f)).ToList()
     End Function
 
-    ''' <summary>Nothing holding <paramref name="marker"/> is printed within a few seconds.</summary>
+    ''' <summary>Nothing holding <paramref name="marker"/> is printed: the add-in has had its turn and CUPS has no job left.</summary>
     Public Function NothingPrinted(marker As String) As Boolean
-        Ui.Pump(4000)
+        Ui.Pump(2000)
+        Ui.PumpUntil(Function() Tool("lpstat", "-o").Trim() = "", 40)
         Return NewFiles(marker).Count = 0
     End Function
 
