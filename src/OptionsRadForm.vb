@@ -395,6 +395,12 @@ Public Class OptionsRadForm
             ' settings already written.
             .Save()
         End With
+        ' A row typed into the grid's new row reaches the discard points once its edit is ended; a
+        ' new row left without text is not a discard point and stays out.
+        Try
+            DiscardPointsBindingSource1.EndEdit()
+        Catch ex As NoNullAllowedException
+        End Try
         DiscardPoints1.SaveXML()
         ' Hide keeps this instance alive. If the same instance is shown again, Load and the
         ' Prepare steps do not run again.

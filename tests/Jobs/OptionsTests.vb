@@ -58,7 +58,7 @@ Public Class OptionsTests
     End Sub
 
     <Fact>
-    Public Sub J8_DiscardPoint_EditedInGrid_SavedToXml_ReadBack_CutsQuickPrint()
+    Public Sub J8_DiscardPoint_AddedInGrid_SavedToXml_ReadBack_CutsQuickPrint()
         Ui.Run(Sub()
                    Service.Start()
                    Using host As New AddinHost()
@@ -67,11 +67,12 @@ Public Class OptionsTests
                        Dim texts As String() = Nothing, gridWidth As Integer
                        host.Dialogs.On("OptionsRadForm", Sub(f)
                                                              texts = CType(f, PrintJust1.OptionsRadForm).DiscardPoints1._DiscardPoints.Cast(Of PrintJust1.DiscardPoints.DiscardPointsRow).Select(Function(r) r.Text).ToArray()
-                                                             ' The grid spans its tab once shown; the user overtypes the first discard point in it (moving Mono's grid's current cell hangs here).
+                                                             ' The grid spans its tab once shown; the user types a discard point into the new row, where
+                                                             ' the grid stands and has begun a row of its binding source (moving its current cell hangs here).
                                                              Dim tab = Ctl(Of TabControl)(f, "TabControlAdv1"), grid = Ctl(Of DataGridView)(f, "DiscardPointsDataGridView")
                                                              tab.SelectedTab = tab.TabPages("tabDiscardPoints")
                                                              gridWidth = grid.Width * 100 \ tab.SelectedTab.ClientSize.Width
-                                                             grid.Rows(0).Cells(1).Value = "Sent from my J8"
+                                                             grid.CurrentRow.Cells(1).Value = "Sent from my J8"
                                                              Dialogs.ClickButton(f, "btnSaveAndClose")
                                                          End Sub, 1)
                        Dim xml = Path.Combine(AddinHost.DataFolder, "PrintPage1DiscardPoints.xml")
@@ -85,7 +86,7 @@ Public Class OptionsTests
                        Dim printed As New Printed()
                        host.SelectMails("Discard J8")
                        host.Outlook.PressShortcut("Ctrl+Q")
-                       ' Read back from the file by trimming: the edited discard point cuts the mail.
+                       ' Read back from the file by trimming: the added discard point cuts the mail.
                        Dim text = Printed.Text(printed.WaitFor("J8KEEP").Single())
                        Assert.DoesNotContain("J8GONE", text)
                    End Using
