@@ -797,9 +797,9 @@ Public Class AddinModule
 
         adxRibbonButtonSetup.ScreenTip = strOptionsScreenTip
         AdxRibbonButtonSetupE.ScreenTip = strOptionsScreenTip
-        adxRibbonButtonSetup.ScreenTip = "Here you can alter the way controls behave, edit discard points and set other optio" & _
+        adxRibbonButtonSetup.SuperTip = "Here you can alter the way controls behave, edit discard points and set other optio" & _
             "ns."
-        AdxRibbonButtonSetupE.ScreenTip = "Here you can alter the way controls behave, edit discard points and set other optio" & _
+        AdxRibbonButtonSetupE.SuperTip = "Here you can alter the way controls behave, edit discard points and set other optio" & _
             "ns."
 
     End Sub
@@ -1407,7 +1407,10 @@ Public Class AddinModule
             PrepareWordDocumentIfNeeded()
         End If
 
-        frm.Close()
+        If frm IsNot Nothing Then
+            frm.Close()
+            frm.Dispose()
+        End If
 
         Log.Record("User used options form")
 
@@ -2165,14 +2168,14 @@ Public Class AddinModule
                 objSelection = objExp.Selection
                 If objSelection.Count = 0 Then
                     MsgBox("There is no mail item selected.")
-                    Exit Sub
+                    Exit Try
                 End If
 
                 Try
                     Try
                         For i As Integer = 1 To objSelection.Count
                             If blnUserCancelledPrintDialog Then
-                                Exit Sub
+                                Exit For
                             End If
 
                             Try

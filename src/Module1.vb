@@ -225,7 +225,7 @@ Partial Module Module1
             ' The Try wraps the whole loop, so the first file that fails to delete stops the rest.
             ' The logged path is the one that failed.
             For Each fic1 In fic
-                If fic1.Extension.ToLower = ".png" Or fic1.Extension.ToLower = ".jpg" Or fic1.Extension = ".gif" Then
+                If fic1.Extension.ToLower = ".png" Or fic1.Extension.ToLower = ".jpg" Or fic1.Extension.ToLower = ".gif" Then
                     If fic1.Exists Then
                         strOtherFilePath = fic1.FullName
                         fic1.Delete()
@@ -325,11 +325,12 @@ Partial Module Module1
                             ' page. Example: 9000 characters over 3 pages gives 3000.
                             If intCharactersOnPage1 = 0 Then intCharactersOnPage1 = CInt(intCharactersInEmail / intPagesInEmail)
                             ' Fraction of characters not printed when printing only page 1.
-                            ' Example: (9000 - 3000) / 9000 ≈ 0.67. This value is only set for
-                            ' emails of more than one page, and ZeroVariablesForTrackingSavings
-                            ' does not reset it.
+                            ' Example: (9000 - 3000) / 9000 ≈ 0.67.
                             InkSavedPrintingPage1 = (intCharactersInEmail - intCharactersOnPage1) / intCharactersInEmail
-
+                        Else
+                            ' One page: page 1 holds every character and printing it saves no ink.
+                            intCharactersOnPage1 = intCharactersInEmail
+                            InkSavedPrintingPage1 = 0
                         End If
                         If CloseCompleteEmailDoc = True AndAlso wrdDocCompleteEmail IsNot Nothing Then
                             strTask = "wrdDocCompleteEmail.Close(SaveChanges:=False)"
@@ -665,9 +666,11 @@ Partial Module Module1
 
             End If
             wdApp = Nothing
-            blnPrintingDocAttachment = False
         Catch ex As Exception
             ErrorHandler.Handle(ex)
+        Finally
+            If objDoc IsNot Nothing Then objDoc.Close(SaveChanges:=False)
+            blnPrintingDocAttachment = False
         End Try
     End Sub
 
@@ -711,14 +714,15 @@ Partial Module Module1
             Log.Record("Print Excel worksheet " & FilePath)
             wbk.PrintOut()
             wbk.Close(False)
-            Thread.CurrentThread.CurrentCulture = culOrig
         Catch ex As Exception
             ErrorHandler.Handle(ex)
         Finally
+            If culOrig IsNot Nothing Then Thread.CurrentThread.CurrentCulture = culOrig
             If wbk IsNot Nothing Then
                 Marshal.ReleaseComObject(wbk)
             End If
             If exApp IsNot Nothing Then
+                exApp.Quit()
                 Marshal.ReleaseComObject(exApp)
             End If
         End Try
@@ -831,6 +835,7 @@ Partial Module Module1
         Finally
             ' In Finally, so the default printer is restored after success, cancel or error alike.
             ResetPrinter()
+            frmPJ1.Dispose()
 
             Log.EndMethod()
             Log.WriteToFile()
@@ -1148,8 +1153,8 @@ Partial Module Module1
                 Dim s As New System.Text.StringBuilder
                 For intA As Integer = 1 To olMail.Attachments.Count
                     If Not AttachmentIsEmbedded(olMail.Attachments.Item(intA)) Then
+                        If s.Length > 0 Then s.Append(", ")
                         s.Append(attCollection(intA).DisplayName)
-                        If intA < attCollection.Count Then s.Append(", ")
                     End If
 
                 Next
@@ -1344,7 +1349,7 @@ Partial Module Module1
         Dim sentMailItem As Outlook.MailItem
         Try
 
-            If (item.GetType() Is GetType(Outlook.MailItem)) Then
+            If TypeOf item Is Outlook.MailItem Then
                 sentMailItem = CType(item, Outlook.MailItem)
                 sb.AppendLine("Subject: " & sentMailItem.Subject)
                 sb.AppendLine("From: " & sentMailItem.SenderName)
@@ -1539,8 +1544,8 @@ Partial Module Module1
             My.Settings.CompanyOptionEnforceTreatAllMessagesAsReadOnly = False
         End If
 
-        ' The footer text is stored in lower case because the value is lowered before use.
-        strTempValue = RegManager.Read("EnforcedCompanyFooter").ToLower
+        ' The footer text is stored as the company wrote it.
+        strTempValue = RegManager.Read("EnforcedCompanyFooter")
         If String.IsNullOrEmpty(strTempValue) Then
             My.Settings.CompanyOptionEnforceCustomizedFooter = False
         Else

@@ -184,6 +184,8 @@ Public Class OptionsRadForm
                 chkCalculateSavings.Enabled = False
                 chkCalculateSavings.Checked = False
                 chkCalculateSavings.Text = "The Calculate Savings option has been turned off by your company."
+            Else
+                chkCalculateSavings.Checked = My.Settings.CalculateSavings
             End If
         End If
         If My.Settings.CompanyOptionEnforceDoubleSidePrinting Then
@@ -199,6 +201,7 @@ Public Class OptionsRadForm
                 chkDoubleSidedPrinting.Checked = False
             Else
                 chkDoubleSidedPrinting.Enabled = True
+                chkDoubleSidedPrinting.Checked = My.Settings.DoubleSidedPrinting
             End If
         End If
     End Sub
@@ -229,8 +232,8 @@ Public Class OptionsRadForm
             chkExplanationOnPrintout.Checked = My.Settings.PrintPP1FooterOnTruncatedEmails
         End If
         ' An enforced footer is shown read-only and is written back unchanged on save.
+        txtCustomFooter.Text = My.Settings.CustomizedFooter
         If My.Settings.CompanyOptionEnforceCustomizedFooter Then
-            txtCustomFooter.Text = My.Settings.CustomizedFooter
             txtCustomFooter.Enabled = False
         End If
     End Sub
@@ -270,9 +273,9 @@ Public Class OptionsRadForm
         Else
             chkPrintOnArrival.Enabled = True
             chkPrintOnArrival.Checked = My.Settings.PrintOnArrival
-            chkKeepMailUnRead.Checked = My.Settings.KeepUnReadAfterPrintOnArrival
             lblPrintOnArrivalCompany.Visible = False
         End If
+        chkKeepMailUnRead.Checked = My.Settings.KeepUnReadAfterPrintOnArrival
 
         chkPrintOnSend.Checked = My.Settings.PrintOnSend
         chkPromptBeforePrintOnSend.Checked = My.Settings.PromptBeforePrintOnSend
@@ -408,8 +411,8 @@ Public Class OptionsRadForm
     End Sub
 
     Private Sub ChkTreatAllEmailsAsReadOnly_CheckedChanged(sender As Object, e As EventArgs) Handles chkTreatAllEmailsAsReadOnly.CheckedChanged
-        ' This also fires when PrepareTreatAllAsReadOnlyTab sets Checked from False to True on
-        ' load, so loading a True value marks the option as changed. Nothing here resets the flag.
-        My.Settings.TreatAllMessagesOptionHasBeenChanged = True
+        ' This also fires when PrepareTreatAllAsReadOnlyTab sets Checked on load, which is no
+        ' change by the user. Nothing here resets the flag.
+        If blnLoaded Then My.Settings.TreatAllMessagesOptionHasBeenChanged = True
     End Sub
 End Class

@@ -511,6 +511,7 @@ Public Class PrintDialogueRadForm
                 ' hidden row's height is taken off by hand.
                 grpStatisitics.Height -= DoubleSidedSheetsPanel.Height
             End If
+            grpStatisitics.Height = CInt(grpStatisitics.Height * Magnification)
             i = i + grpStatisitics.Height
         End If
 

@@ -1,6 +1,6 @@
 ' Stand-in for Microsoft Excel's object model (Microsoft.Office.Interop.Excel): the Application
-' that CreateObject("Excel.Application") makes (found by its ProgId), its Workbooks, and
-' LanguageSettings giving the user-interface language as a culture id.
+' that CreateObject("Excel.Application") makes (found by its ProgId), its Workbooks,
+' LanguageSettings giving the user-interface language as a culture id, and Quit.
 Imports System.Runtime.InteropServices
 
 Namespace Microsoft.Office.Interop.Excel
@@ -23,6 +23,10 @@ Namespace Microsoft.Office.Interop.Excel
                 Return _languageSettings
             End Get
         End Property
+
+        ''' <summary>Ends this Excel. The stand-in runs in no process of its own, and its workbooks hold only their text, so nothing is left to end.</summary>
+        Public Sub Quit()
+        End Sub
     End Class
 
     Public Class LanguageSettings

@@ -16,6 +16,10 @@ Public Class OptionsTests
                    Using host As New AddinHost()
                        host.AddMail("Inbox", "Options J7", "Body J7OPT")
                        host.Start()
+                       ' Stored choices that the user leaves as they are in the form.
+                       PrintJust1.My.Settings.CustomizedFooter = "Printed by J7 Footer"
+                       PrintJust1.My.Settings.CalculateSavings = True
+                       PrintJust1.My.Settings.DoubleSidedPrinting = True
                        Dim tabs As String() = Nothing
                        host.Dialogs.On("OptionsRadForm", Sub(f)
                                                              tabs = Ctl(Of TabControl)(f, "TabControlAdv1").TabPages.Cast(Of TabPage).Select(Function(p) p.Name).ToArray()
@@ -38,6 +42,9 @@ Public Class OptionsTests
                        PrintJust1.My.Settings.Reload()
                        Assert.Equal("T", PrintJust1.My.Settings.ShortCutKeyForPP1)
                        Assert.True(PrintJust1.My.Settings.PrintOnSend)
+                       Assert.Equal("Printed by J7 Footer", PrintJust1.My.Settings.CustomizedFooter)
+                       Assert.True(PrintJust1.My.Settings.CalculateSavings, "calculate savings")
+                       Assert.True(PrintJust1.My.Settings.DoubleSidedPrinting, "double-sided")
                        ' Applied: captions, shortcuts, interception, read-only rule.
                        Assert.NotNull(host.Addin.FindRibbonItem(host.Explorer, "PJ1 Dialog (CTRL+T)"))
                        Assert.NotNull(host.Addin.FindRibbonItem(host.Explorer, "Quick Print"))
