@@ -4,7 +4,7 @@ Imports PrintJust1.PP1WebService
 Module VersionChecking
 
     Friend Sub CheckForNewVersionAndShowMessageTheFirstTimeEachIsAvailble()
-        Dim alreadyChecked As Boolean
+        Static alreadyChecked As Boolean
         If oLicence.UpdateMessagesProhibited Then Exit Sub
         If alreadyChecked Then Exit Sub
         If Not oLicence.UpdateMessagesProhibited AndAlso RegManager.CheckingForNewVersionIsEnabled() Then StartCheckForNewVersion()

@@ -54,6 +54,10 @@ Public Class AddinHost
         PrintJust1.My.Settings.Properties("PrintJust1_PP1WebService_PP1Service").DefaultValue = Service.Url
         PrintJust1.My.Settings.Reload()
         Browser.Clear()
+        ' A new Outlook process: the add-in's once-a-session version check not yet made.
+        GetType(PrintJust1.AddinModule).Assembly.GetType("PrintJust1.VersionChecking") _
+            .GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static) _
+            .Single(Function(f) f.Name.EndsWith("$alreadyChecked")).SetValue(Nothing, False)
         Dialogs.Click("GetLicenceOrEvaluateRadForm", firstRunChoice, 1)
     End Sub
 
