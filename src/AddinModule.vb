@@ -606,9 +606,7 @@ Public Class AddinModule
         Try
             'To prepare the DLL Add-in to be used, Initialise it with CurrentInstance.OutlookApp from this Outlook adn with the AssemblyInfo from this app
 
-            Dim AssemblyInfo As Microsoft.VisualBasic.ApplicationServices.AssemblyInfo = My.Application.Info
-
-            AddinUtils.Init(CurrentInstance.OutlookApp, AssemblyInfo)
+            AddinUtils.Init(CurrentInstance.OutlookApp, My.Application.Info)
 
             Try
                 Log.List("Remembered printer: " & My.Settings.SelectedPrinterName)
@@ -776,11 +774,11 @@ Public Class AddinModule
 
     Private Sub SetToolBarCaptionsAndTooltips()
 
-        Dim strSevennIBM As String = String.Format("The {0} dialogue box gives you the option to print the current email(s) without any appended emails or other discardable text.", Info.ProductName)
+        Dim strDialogueBoxSuperTip As String = String.Format("The {0} dialogue box gives you the option to print the current email(s) without any appended emails or other discardable text.", Info.ProductName)
 
         AdxRibbonGroupExplorer.Caption = Info.ProductName
         AdxRibbonButtonPrintPage1Explorer.ScreenTip = String.Format("{0}: Dialogue box", Info.ProductName)
-        AdxRibbonButtonPrintPage1Explorer.SuperTip = strSevennIBM
+        AdxRibbonButtonPrintPage1Explorer.SuperTip = strDialogueBoxSuperTip
         AdxRibbonButtonQuickPrintExplorer.ScreenTip = String.Format("{0} Quick Print", Info.ProductName)
         AdxRibbonButtonQuickPrintExplorer.SuperTip = "Quick print trims off discardable text and prints a single copy on the default prin" & _
             "ter without a dialogue box."
@@ -788,7 +786,7 @@ Public Class AddinModule
 
         AdxRibbonGroupInspector.Caption = Info.ProductName
         AdxRibbonButtonPrintPage1Inspector.ScreenTip = String.Format("{0}: Dialogue box", Info.ProductName)
-        AdxRibbonButtonPrintPage1Inspector.SuperTip = strSevennIBM
+        AdxRibbonButtonPrintPage1Inspector.SuperTip = strDialogueBoxSuperTip
         AdxRibbonButtonQuickPrintInspector.ScreenTip = String.Format("{0} Quick Print", Info.ProductName)
         AdxRibbonButtonQuickPrintInspector.SuperTip = "Quick print trims off discardable text and prints a single copy on the default prin" & _
             "ter without a dialogue box."
@@ -894,7 +892,7 @@ Public Class AddinModule
         Dim strMsg As String = String.Empty
 
         Dim strConfirmPrinter As String = String.Empty
-        Dim strConfirmOnTrim As String = String.Empty
+        Dim strConfirmPrinterBackToDefault As String = String.Empty
         Dim strMethod As String = String.Empty
 
         Try
@@ -925,19 +923,19 @@ Public Class AddinModule
             End If
 
             strMethod = "ConfirmChangeOfPrinterBackToDefault"
-            strConfirmOnTrim = RegManager.Read(regKeyNameRequireUserToConfirmChangeOfPrinterBackToDefault)
+            strConfirmPrinterBackToDefault = RegManager.Read(regKeyNameRequireUserToConfirmChangeOfPrinterBackToDefault)
 
-            If strConfirmOnTrim.ToLower.Trim = "true" Then
+            If strConfirmPrinterBackToDefault.ToLower.Trim = "true" Then
                 blnRequireUserToConfirmChangeOfPrinterBackToDefault = True
             Else
-                Log.Record("Registry entry ConfirmChangeOfPrinterBackToDefault: " & strConfirmOnTrim)
+                Log.Record("Registry entry ConfirmChangeOfPrinterBackToDefault: " & strConfirmPrinterBackToDefault)
                 blnRequireUserToConfirmChangeOfPrinterBackToDefault = False
             End If
 
         Catch ex As Exception
             strMsg = "Pause: " & strDelay
             strMsg = strMsg & vbNewLine & "ConfirmChangeOfPrinteFromDefault: " & strConfirmPrinter
-            strMsg = strMsg & vbNewLine & "ConfirmChangeOfPrinterBackToDefault: " & strConfirmOnTrim
+            strMsg = strMsg & vbNewLine & "ConfirmChangeOfPrinterBackToDefault: " & strConfirmPrinterBackToDefault
 
             ErrorHandler.Handle(ex, strMethod, strMsg)
         End Try
@@ -1124,7 +1122,7 @@ Public Class AddinModule
             If My.Settings.CompanyOptionEnforceTreatAllMessagesAsReadOnly Then
                 folderIsReadOnly = True
             Else
-                If CBool(My.Settings.TreatAllMessagesOptionHasBeenChanged) Then
+                If My.Settings.TreatAllMessagesOptionHasBeenChanged Then
                     If oLicence.Licenced Then
                         If My.Settings.TreatAllMessagesAsReadOnly Then
                             folderIsReadOnly = True
@@ -1621,8 +1619,6 @@ Public Class AddinModule
         If blnInspectorHasFocus Then
 
             If Not OutlookApp.ActiveInspector Is Nothing Then
-                Dim oInspector As Outlook.Inspector = OutlookApp.ActiveInspector
-
                 Select Case My.Settings.ShortcutPAction
 
                     Case Is = strKeyboardShortcutPActionPP1
@@ -1852,7 +1848,7 @@ Public Class AddinModule
                 Dim oCurrentItemType As Outlook.OlItemType
                 oCurrentItemType = OLUtils.GetCurrentFolderItemType()
 
-                If oCurrentItemType = 0 Then
+                If oCurrentItemType = Outlook.OlItemType.olMailItem Then
 
                     If Not oLicence.PrintingAllowed Then
                         blnUsePP1ForBuiltInControls = False
