@@ -49,7 +49,7 @@ Partial Module Module1
 
 #Region "Constants"
 
-    Friend Const strHtmlHeaderDefault As String = "<!DOCTYPE HTML Friend""-//W3C//DTD HTML 3.2//EN"">  <HTML>  <HEAD>    <META NAME=""Generator"" CONTENT=""MS Exchange Server version 08.01.0240.003"">  <TITLE></TITLE>  </HEAD>"
+    Friend Const strHtmlHeaderDefault As String = "<!DOCTYPE HTML PUBLIC ""-//W3C//DTD HTML 3.2//EN"">  <HTML>  <HEAD>    <META NAME=""Generator"" CONTENT=""MS Exchange Server version 08.01.0240.003"">  <TITLE></TITLE>  </HEAD>"
     ''' <summary>
     ''' Evaluation limit checked by IfNotLicencedIncrementEvaluationCounter.
     ''' </summary>
@@ -215,11 +215,10 @@ Partial Module Module1
     End Function
 
     Private Sub ClearSavedImages()
-        Dim FolderPath As String = AppDataFolderPath
-        Dim FInfo As New DirectoryInfo(FolderPath)
+        Dim dirI As New DirectoryInfo(AppDataFolderPath)
         Dim fic As FileInfo()
         Dim fic1 As FileInfo
-        fic = FInfo.GetFiles()
+        fic = dirI.GetFiles()
         Dim strOtherFilePath As String = String.Empty
         Try
             ' The Try wraps the whole loop, so the first file that fails to delete stops the rest.
@@ -508,10 +507,6 @@ Partial Module Module1
     End Sub
 
     Friend Sub PrintSingleMessage(ByVal ShowDialogue As Boolean)
-        Dim blnRead As Boolean
-
-        blnRead = True
-
         Log.BlankLine()
 
         Log.NewMethod("PrintSingleMessage")
@@ -730,19 +725,19 @@ Partial Module Module1
 
     Private Sub PrintOtherAttachment(ByVal FilePath As String)
 
-        Dim siPdf As ProcessStartInfo = New ProcessStartInfo()
-        siPdf.FileName = FilePath
-        siPdf.WindowStyle = ProcessWindowStyle.Hidden
-        siPdf.Verb = "printto"
+        Dim siPrintTo As ProcessStartInfo = New ProcessStartInfo()
+        siPrintTo.FileName = FilePath
+        siPrintTo.WindowStyle = ProcessWindowStyle.Hidden
+        siPrintTo.Verb = "printto"
         ' The printto verb takes the printer name as a quoted argument. It only works for file
         ' types whose handler supports printto.
-        siPdf.Arguments = Chr(34) & CurrentWindowsDefaultPrinterName & Chr(34)
-        siPdf.CreateNoWindow = True
-        siPdf.UseShellExecute = True
+        siPrintTo.Arguments = ControlChars.Quote & CurrentWindowsDefaultPrinterName & ControlChars.Quote
+        siPrintTo.CreateNoWindow = True
+        siPrintTo.UseShellExecute = True
 
         Try
             Log.Record("Print other attachment: " & FilePath)
-            Process.Start(siPdf)
+            Process.Start(siPrintTo)
 
         Catch exProcess As Exception
             MessageBox.Show(exProcess.Message)
@@ -806,7 +801,7 @@ Partial Module Module1
                     Select Case True
 
                         Case .optPrintPages.Checked
-                            PrintSelectedPages2(CInt(.NumberOfPagesToPrintUpDown.Value), CInt(.NumberOfCopiesUpDown.Value))
+                            PrintSelectedPages(CInt(.NumberOfPagesToPrintUpDown.Value), CInt(.NumberOfCopiesUpDown.Value))
 
                         Case .optFullText.Checked
                             PrintMultipleCopies(CInt(.NumberOfCopiesUpDown.Value), True)
@@ -1007,7 +1002,7 @@ Partial Module Module1
         End Try
     End Sub
 
-    Private Sub PrintSelectedPages2(ByVal intPages As Integer, ByVal intCopies As Integer)
+    Private Sub PrintSelectedPages(ByVal intPages As Integer, ByVal intCopies As Integer)
 
         If intPages = 0 Then Exit Sub
         If intCopies = 0 Then Exit Sub
@@ -1015,7 +1010,7 @@ Partial Module Module1
         Try
 
             For i As Integer = 1 To intCopies
-                Log.Record("PrintSelectedPages2")
+                Log.Record("PrintSelectedPages")
                 ' Prints from wrdDocCompleteEmail, so this only works if CalculateSavings ran with
                 ' AfterTrimming False and left that document open. Word must not have been
                 ' restarted since.
@@ -1071,18 +1066,18 @@ Partial Module Module1
 
     End Sub
 
-    Private Sub AddHeaderParagraphToMimicOutlookPrintStyle(ByVal wrdDoc2 As Word.Document)
-        Dim wdPara2 As Word.Paragraph = Nothing
+    Private Sub AddHeaderParagraphToMimicOutlookPrintStyle(ByVal p_Doc As Word.Document)
+        Dim wdPara As Word.Paragraph = Nothing
         Dim wdSel As Word.Selection = Nothing
 
         Try
 
-            If wrdDoc2 IsNot Nothing Then
-                wdPara2 = wrdDoc2.Paragraphs.Add
-                wdPara2.Range.Text = OutlookUserName
-                wdPara2.Range.Font.Size = 12
-                wdPara2.Range.Font.Bold = True
-                wdPara2.Range.Select()
+            If p_Doc IsNot Nothing Then
+                wdPara = p_Doc.Paragraphs.Add
+                wdPara.Range.Text = OutlookUserName
+                wdPara.Range.Font.Size = 12
+                wdPara.Range.Font.Bold = True
+                wdPara.Range.Select()
                 ' The formatting goes through the application Selection, so it relies on the
                 ' paragraph having just been selected.
                 wdSel = wdApp.Selection
@@ -1106,8 +1101,8 @@ Partial Module Module1
                 Marshal.ReleaseComObject(wdSel)
             End If
 
-            If wdPara2 IsNot Nothing Then
-                Marshal.ReleaseComObject(wdPara2)
+            If wdPara IsNot Nothing Then
+                Marshal.ReleaseComObject(wdPara)
             End If
 
         End Try
@@ -1457,7 +1452,7 @@ Partial Module Module1
         Dim strEnforceAllowPrintPages As String = regKeyNameAllowPrintPages
 
 
-        Dim bStrCalculateSavings = "CalculateSavings"
+        Dim strCalculateSavings = "CalculateSavings"
 
 
         Dim strTempValue As String
@@ -1590,7 +1585,7 @@ Partial Module Module1
 
         ' Read last, so this key decides CalculateSavings even when EnforceCollectPageCountData
         ' was "true". An empty value turns savings off.
-        strTempValue = RegManager.Read(bStrCalculateSavings).ToLower
+        strTempValue = RegManager.Read(strCalculateSavings).ToLower
         If strTempValue = String.Empty Then
             My.Settings.CalculateSavings = False
         ElseIf strTempValue = "true" Then
