@@ -7,8 +7,7 @@ Public Class OptionsRadForm
     Private Sub OptionsRadForm_Load(sender As Object, e As EventArgs) Handles Me.Load
 
         'set the width to the screen width if necessary since this this a high resolution screen that does not get this right.
-        Dim iWidth As Integer = Me.Width
-        If iWidth > Screen.PrimaryScreen.WorkingArea.Width Then
+        If Me.Width > Screen.PrimaryScreen.WorkingArea.Width Then
             Me.Width = Screen.PrimaryScreen.WorkingArea.Width
         End If
 
@@ -317,7 +316,7 @@ Public Class OptionsRadForm
         End If
     End Sub
 
-    Private Sub RadButtonDeleteLicence_Click(sender As Object, e As EventArgs) Handles btnDeleteLicence.Click
+    Private Sub btnDeleteLicence_Click(sender As Object, e As EventArgs) Handles btnDeleteLicence.Click
         Try
 
             ' With YesNo buttons the dialog can only return Yes or No.
@@ -368,7 +367,7 @@ Public Class OptionsRadForm
     ''' Save writes every control's value, including locked ones. A disabled checkbox that was
     ''' cleared is stored as False.
     ''' </summary>
-    Private Sub RadButtonSaveAndClose_Click(sender As Object, e As EventArgs) Handles btnSaveAndClose.Click
+    Private Sub btnSaveAndClose_Click(sender As Object, e As EventArgs) Handles btnSaveAndClose.Click
         With My.Settings
             .ShortCutKeyForPP1 = ComboBox1.Text
             .ShortCutKeyForPP1Q = ComboBoxQ.Text
@@ -382,7 +381,7 @@ Public Class OptionsRadForm
             .PrintPP1FooterOnTruncatedEmails = chkExplanationOnPrintout.Checked
             .CustomizedFooter = txtCustomFooter.Text
 
-            My.Settings.CalculateSavings = chkCalculateSavings.Checked
+            .CalculateSavings = chkCalculateSavings.Checked
             .PrintPagesOptionAvailable = chkAllowPrintPages.Checked
             .PrintPagesOnByDefault = chkPrintPagesIsDefault.Checked
             .SearchForAlternativeFileLocations = chkMultipleLocationsForData.Checked

@@ -276,18 +276,18 @@ Public Class PrintDialogueRadForm
                     ' The first checked radio button wins. If none is checked, lblMiscText keeps
                     ' its previous text.
                     Case optJustCurrentMessage.Checked
-                        Dim strMiscText As System.Text.StringBuilder = New System.Text.StringBuilder
+                        Dim sbMiscText As System.Text.StringBuilder = New System.Text.StringBuilder
                         If folderIsReadOnly = True Or String.IsNullOrEmpty(olMail.EntryID) Then
-                            strMiscText.AppendLine("Text was found that can be trimmed.")
+                            sbMiscText.AppendLine("Text was found that can be trimmed.")
                         Else
-                            strMiscText.AppendLine("Text was found that can be trimmed, as shown on screen.")
+                            sbMiscText.AppendLine("Text was found that can be trimmed, as shown on screen.")
                         End If
 
                         ' The Calculate savings option affects the text shown here.
                         If My.Settings.CalculateSavings = False Then
-                            strMiscText.AppendLine("To see the number of pages that can be trimmed turn on Calculate savings. (Click the Options button on the Toolbar.)")
+                            sbMiscText.AppendLine("To see the number of pages that can be trimmed turn on Calculate savings. (Click the Options button on the Toolbar.)")
                         End If
-                        lblMiscText.Text = strMiscText.ToString
+                        lblMiscText.Text = sbMiscText.ToString
                         lblMiscText.BackColor = System.Drawing.Color.Chartreuse
                     Case optPrintPages.Checked
                         If folderIsReadOnly = True Or String.IsNullOrEmpty(olMail.EntryID) Then
@@ -361,13 +361,13 @@ Public Class PrintDialogueRadForm
                     ' The / gives a fractional result that CInt rounds. For example, 5000
                     ' characters over 3 pages gives 1667. A zero page count makes this line throw;
                     ' the Catch below reports it and leaves the remaining labels as they were.
-                    Dim charsPerPageTrimmed As Integer = CInt(intCharactersInEmail / intPagesInEmail)
+                    Dim charsPerPageInEmail As Integer = CInt(intCharactersInEmail / intPagesInEmail)
                     lblPagesAfterTrimming.Text = CStr(NumberOfPagesToPrintUpDown.Value) ' This will be page count value set by User but not more than the trimmed page count.
 
                     lblSheetsAfterTrimming.Text = CStr(SheetsNeeded(CInt(NumberOfPagesToPrintUpDown.Value)))
                     If NumberOfPagesToPrintUpDown.Value = intPagesInEmail Then
                         lblCharsAfterTrimming.Text = String.Format("{0:#,###,##0}", intCharactersInEmail)
-                    Else : lblCharsAfterTrimming.Text = String.Format("{0:#,###,##0}", charsPerPageTrimmed * NumberOfPagesToPrintUpDown.Value)
+                    Else : lblCharsAfterTrimming.Text = String.Format("{0:#,###,##0}", charsPerPageInEmail * NumberOfPagesToPrintUpDown.Value)
                     End If
 
                     ' LITERALLY PRINTING PAGE 1:
@@ -557,25 +557,25 @@ Public Class PrintDialogueRadForm
     ''' buttons that share a container, so the others are cleared here by hand. The sender is found
     ''' by its caption, so the three captions must stay distinct.
     ''' </summary>
-    Private Sub OptJustCurrentMessage_Click(sender As Object, e As EventArgs) Handles optJustCurrentMessage.Click, optPrintPages.Click, optFullText.Click
+    Private Sub PrintOption_Click(sender As Object, e As EventArgs) Handles optJustCurrentMessage.Click, optPrintPages.Click, optFullText.Click
 
         ' When changes to radio or numeric values are made, the message box is altered or ink savings values are caluclated and displayed
         ' Changes in radio button values are reflected by changes in the calculations.
-        Dim c As String = CType(sender, RadioButton).Text
+        Dim strCaption As String = CType(sender, RadioButton).Text
 
         ' Enable and disable NumberOfPagesToPrintUpDown so that it is only available when
         ' optPrintPages is checked
-        If c = optJustCurrentMessage.Text Then
+        If strCaption = optJustCurrentMessage.Text Then
             optPrintPages.Checked = False
             optFullText.Checked = False
             NumberOfPagesToPrintUpDown.Enabled = False
             Log.Record("User changed optJustCurrentMessage to " & optJustCurrentMessage.Checked.ToString)
-        ElseIf c = optPrintPages.Text Then
+        ElseIf strCaption = optPrintPages.Text Then
             optJustCurrentMessage.Checked = False
             optFullText.Checked = False
             NumberOfPagesToPrintUpDown.Enabled = True
             Log.Record("User changed optPrintPages to " & optPrintPages.Checked.ToString)
-        ElseIf c = optFullText.Text Then
+        ElseIf strCaption = optFullText.Text Then
             optJustCurrentMessage.Checked = False
             optPrintPages.Checked = False
             NumberOfPagesToPrintUpDown.Enabled = False
@@ -627,12 +627,10 @@ Public Class PrintDialogueRadForm
             ' For example, a value of 3 turns the message into "...print pages 1 to 3 even
             ' though...".
             If NumberOfPagesToPrintUpDown.Value > 1 Then
-                Dim modifiedWarning As String
                 ' Visible reads False whenever a parent is hidden, so the text is not rewritten
                 ' while grpMessage is hidden or before the form is shown.
                 If lblMiscText.Visible = True Then
-                    modifiedWarning = strOriginalPrintPage1Message.Replace("the whole of page 1", "pages 1 to " & NumberOfPagesToPrintUpDown.Value.ToString)
-                    lblMiscText.Text = modifiedWarning
+                    lblMiscText.Text = strOriginalPrintPage1Message.Replace("the whole of page 1", "pages 1 to " & NumberOfPagesToPrintUpDown.Value.ToString)
                 End If
             End If
 

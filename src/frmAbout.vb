@@ -11,7 +11,7 @@ Public Class frmAbout
         Me.Close()
     End Sub
 
-    Private Sub Dialog1_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub frmAbout_Load(sender As Object, e As EventArgs) Handles Me.Load
         Me.Text = AddinUtils.Info.ProductName
         lblTitle.Text = AddinUtils.Info.ProductName
         Me.LinkLabel1.Text = AddinUtils.Info.CompanyWebAddress
