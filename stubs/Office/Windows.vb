@@ -31,10 +31,12 @@ Namespace Microsoft.Office.Interop.Outlook
             Controls.Add(RibbonArea)
             Controls.Add(MenuBar)
             MainMenuStrip = MenuBar
-            ' Mono leaves a window disabled when a modal dialog ends by hiding itself (Windows enables
-            ' it again, as the add-in's Options dialog expects): enable it once no dialog is shown.
+            ' Mono leaves a window disabled when a modal dialog ends by hiding itself, and drops the
+            ' activation (WM_ACTIVATE, &H6, with WA_ACTIVE, 1) it got meanwhile, so it takes no keys. Windows
+            ' enables the owner again and makes it the active window, as the add-in's dialogs expect: once
+            ' no dialog is shown, enable it and, where it is the active window, hand it that activation again.
             Dim enabler As New System.Windows.Forms.Timer With {.Interval = 250, .Enabled = True}
-            AddHandler enabler.Tick, Sub() If Not Enabled AndAlso Not System.Windows.Forms.Application.OpenForms.Cast(Of Form).Any(Function(f) f.Modal AndAlso f.Visible) Then Enabled = True
+            AddHandler enabler.Tick, Sub() If Not Enabled AndAlso Not System.Windows.Forms.Application.OpenForms.Cast(Of Form).Any(Function(f) f.Modal AndAlso f.Visible) Then Enabled = True : If ActiveForm Is Me Then WndProc(Message.Create(Handle, &H6, New IntPtr(1), IntPtr.Zero))
             AddHandler Disposed, Sub() enabler.Dispose()
             AddHandler Shown, Sub() app.WindowActivated(window)
             AddHandler Activated, Sub() app.WindowActivated(window)
